@@ -20,11 +20,6 @@ Imports Microsoft.Web.WebView2.Core
 Partial Friend Class Form1
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Only one window can be locked at a time, so every lock here is released with IntPtr.Zero
-    ''' before the method ends.
-    ''' </summary>
-    Private Declare Auto Function LockWindowUpdate Lib "user32" (ByVal hWndLock As IntPtr) As Boolean
 
 
     ''' <summary>

@@ -26,11 +26,6 @@ Partial Friend Class Form1
     'FOR SWITCHING TOGGLES
 
 
-    ''' <summary>
-    ''' LockWindowUpdate locks one window at a time. Every lock below is paired with a call passing
-    ''' IntPtr.Zero, which releases it.
-    ''' </summary>
-    Private Declare Auto Function LockWindowUpdate Lib "user32" (ByVal hWndLock As IntPtr) As Boolean
 
 #End Region
 

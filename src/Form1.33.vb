@@ -7,9 +7,6 @@ Imports Microsoft.WindowsAPICodePack.Taskbar
 Partial Class Form1
     Inherits Form
 
-    Const musicFilesTypes As String = "*.mp3;*.wma;*.wav;*.flac;*.mid;*.m4a;*.m3a;*.m2a;*.m1a;*.mka;*.snd;*.au;*.aac;*.aif;*.aiff;*.aifc;*.adt;*.adts;*.mp2;*.mp1;*.rmi;*.ogg;*.oga;*.midi;*.ape;*.mpc;*.opus;*.wv"
-    Const videoFilesTypes As String = "*.dv;*.mp4;*.wmv;*.mpg;*.avi;*.mts;*.mkv;*.mov;*.flv;*.vob;*.ogv;*.3gp;*.3g2;*.mp4s;*.wmvs;*.mpgs;*.avis;*.avs;*.m2ts;*.mk3d;*.m4v;*.mp4v;*.asf;*.m2t;*.ts;*.tts;*.wtv;*.mpeg;*.m1v;*.m2v;*.mod;*.mpa;*.mpe;*.webm;*.f4v;*.ogm;*.3gp2;*.3gpp;*.mxf;*.ivf;*.evo;*.hdmov;*.qt;*.rm;*.video;*.srt"
-    Const browserFilesTypes As String = "*.mht;*.htm;*.html;*.xml;*.url;*.uri;*.txt;*.asc;*.csv;*.log;*.bat;*.ps1;*.vbs;*.vb;*.cs;*.vbproj;*.csproj;*.user;*.sln;*.myapp;*.config;*.manifest"
     Private WithEvents treeFilesListIn As ListViewScroll, treeFilesListOut As ListViewScroll
 
     Private Sub treeFilesList_DragEnter(sender As Object, e As DragEventArgs) Handles treeFilesListIn.DragEnter, treeFilesListOut.DragEnter

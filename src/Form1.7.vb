@@ -10,7 +10,6 @@ Partial Friend Class Form1
 
 #Region "Windows Form Designer generated code "
 
-    Private Property FormFoldersTree As System.Windows.Forms.Form
 
 #End Region
 

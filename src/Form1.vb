@@ -430,7 +430,7 @@ Partial Friend Class Form1
 
     Private Const originXoffsetLabelWarning As Integer = 40
     Private Const originYoffsetLabelWarning As Integer = 40
-    Private Const fontSizeLabelWarning As Integer = 20
+    Friend Const fontSizeLabelWarning As Integer = 20
 
     ''' <summary>
     ''' Registry paths are written hive-first, the form Registry.GetValue and Registry.SetValue
