@@ -216,7 +216,7 @@ Partial Class Form1
         End Try
     End Sub
 
-    Private Sub Form1_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
         Refresh()
         ' While the folder tree window is shown it is restored with the main form.
         ' FormFolderTree_Activated does the reverse, so the two windows come back together.
@@ -230,7 +230,7 @@ Partial Class Form1
 
     End Sub
 
-    Private Sub Form1_Deactivate(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Deactivate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Deactivate
         ' Minimising the main form turns off any open names, duplicates or path-matching mode.
         If WindowState = FormWindowState.Minimized Then
             If modeOrgNames Then toggleOrgNames(False)
@@ -326,11 +326,11 @@ Partial Class Form1
         End If
     End Sub
 
-    Private Sub Form1_MouseDoubleClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Form1_MouseDoubleClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDoubleClick
         If e.Button = Windows.Forms.MouseButtons.Left Then toggleMiniMode(False)
     End Sub
 
-    Private Sub Form1_MouseUp(sender As System.Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Form1_MouseUp(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
 
         ' The click test uses the browser panel's bounds as the player area. A click inside it
         ' focuses the document only while something is loaded.
@@ -388,8 +388,8 @@ Partial Class Form1
                         flagMouseSet = SetCursorPos(ptClick.X + 32, ptClick.Y + 32)
 
                         If flagMouseSet Then
-                            mouse_event(MOUSEEVENTF_LEFTDOWN, 0, 0, 0, 0)
-                            mouse_event(MOUSEEVENTF_LEFTUP, 0, 0, 0, 0)
+                            mouse_event(MouseEventFlags.MOUSEEVENTF_LEFTDOWN, 0, 0, 0, 0)
+                            mouse_event(MouseEventFlags.MOUSEEVENTF_LEFTUP, 0, 0, 0, 0)
                             flagMouseSet = SetCursorPos(prevMouseLoc.X, prevMouseLoc.Y)
                         End If
                     End If
