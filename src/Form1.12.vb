@@ -201,7 +201,7 @@ Partial Friend Class Form1
 	''' While minimized in music mode, the caption shows the track. On restore, the app title
 	''' returns.
 	''' </summary>
-	Private Sub Form1_LocationChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Form1_LocationChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.LocationChanged
 		If WindowState = FormWindowState.Minimized Then
 			If operMode = "m" Then
 				Me.Text = getNameToCaption()

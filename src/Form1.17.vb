@@ -10,7 +10,7 @@ Partial Friend Class Form1
     ''' into the Shift-only or Control-only branch. Each modifier combination has its own key table
     ''' below.
     ''' </summary>
-    Private Sub Form1_KeyDown(ByVal eventSender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles frmOrgMedia.KeyDown, frmFindDups.KeyDown, frmMatchPaths.KeyDown
+    Private Sub Form1_KeyDown(ByVal eventSender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown, frmOrgMedia.KeyDown, frmFindDups.KeyDown, frmMatchPaths.KeyDown
         ' A nested KeyDown that arrives while an earlier one is still being handled is ignored.
         ' Keys that arrive while processingWinMsg is set are dropped the same way, and that flag
         ' is left unchanged.

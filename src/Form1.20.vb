@@ -26,26 +26,35 @@ Partial Friend Class Form1
         reallyMove = procPars.actionType >= 8
         procPars.actionType = procPars.actionType And 7 ' Equals 7 (0111 in binary)
 
+        ' The action picks the renames: 0 only .jps to .jpe; 1 images .jpg/.png to .jpe/.pns and
+        ' videos *.<ext> to *.S.<ext>; 2 videos *.<ext> to *.<ext>.dv. reallyMove (+8, Shift)
+        ' renames backwards. Images and videos follow the current type, both in auto mode.
+        Dim withImages As Boolean = operMode = "i" OrElse autoModeState
+        Dim withVideos As Boolean = operMode = "v" OrElse autoModeState
+        Dim videoExts As List(Of String) = Split(videoFilesTypes.Replace("*", ""), ";").Where(Function(x) x <> ".srt" AndAlso InStr(";" & video3DFilesTypes & ";", ";*" & x & ";") = 0).ToList
+        If procPars.actionType = 0 Then
+            extsToChange = New Dictionary(Of String, String) From {{".jps", ".jpe"}}
+            rxtsToChange = New Dictionary(Of String, String) From {{".jpe", ".jps"}}
+        End If
+        If reallyMove Then extsToChange = rxtsToChange
+
+        ' "" means the file is skipped.
         rename1File = Function(fileShortName As String) As String
-                          Dim renName As String
-                          renName = fileShortName
-                          For Each frm In extsToChange.Keys
-                              If LCase(Path.GetExtension(fileShortName)) = frm Then
-                                  ' The removal string is applied only when it is non-empty,
-                                  ' because String.Replace rejects an empty search string.
-                                  If LCase(procPars.removeStrForReg) <> "" Then
-                                      renName = renName.Replace(procPars.removeStrForReg, "")
+                          Dim ext As String = LCase(Path.GetExtension(fileShortName))
+                          Dim baseName As String = Path.GetFileNameWithoutExtension(fileShortName)
+                          Select Case procPars.actionType
+                              Case 0, 1
+                                  If (procPars.actionType = 0 OrElse withImages) AndAlso extsToChange.ContainsKey(ext) Then Return baseName & extsToChange(ext)
+                                  If procPars.actionType = 1 AndAlso withVideos AndAlso videoExts.Contains(ext) Then
+                                      Dim is3D As Boolean = LCase(Path.GetExtension(baseName)) = ".s"
+                                      If Not reallyMove AndAlso Not is3D Then Return baseName & ".S" & Path.GetExtension(fileShortName)
+                                      If reallyMove AndAlso is3D Then Return Path.GetFileNameWithoutExtension(baseName) & Path.GetExtension(fileShortName)
                                   End If
-                                  renName = Path.ChangeExtension(renName, extsToChange(frm))
-                              End If
-                          Next
-                          ' A name that reduces to exactly the removal string gives "", which the
-                          ' caller treats as "skip".
-                          If LCase(renName) <> LCase(procPars.removeStrForReg) Then
-                              Return renName
-                          Else
-                              Return ""
-                          End If
+                              Case 2
+                                  If Not reallyMove AndAlso ext <> ".dv" AndAlso videoExts.Contains(ext) Then Return fileShortName & ".dv"
+                                  If reallyMove AndAlso ext = ".dv" AndAlso videoExts.Contains(LCase(Path.GetExtension(baseName))) Then Return baseName
+                          End Select
+                          Return ""
                       End Function
 
         successes = 0

@@ -733,7 +733,7 @@ Partial Class Form1
 
             If DoPattern Then
             Else
-                Dim pattern() As Regex = File1.Pattern
+                Dim pattern() As Regex = File1.Pattern.Split(";"c).Select(Function(w) New Regex("^" & Regex.Escape(w).Replace("\*", ".*").Replace("\?", ".") & "$", RegexOptions.IgnoreCase)).ToArray
                 allFiles = (From f As IO.FileInfo In allFiles Where MultiRegexIsMatch(f, pattern)).ToArray
             End If
 

@@ -352,7 +352,7 @@ Partial Class Form1
       End If
     End If
   End Sub
-  Private Sub changeFormVisibility(ByVal curform As Form, ByVal visibleState As Boolean)
+  Private Sub changeFormVisibility(ByVal curform As Form, Optional ByVal visibleState As Boolean = True)
     Dim curControl As Control
     For Each curControl In curform.Controls
       changeFormVisibility(curControl, visibleState)

@@ -168,6 +168,7 @@ Partial Friend Class Form1
         mediaLabelHelp3D2 = vbCrLf & " " & My.Resources.WorldTexts.wttUcF2ShowSameImageOnLeftAnd & " " & vbCrLf & " " & My.Resources.WorldTexts.wttUcF8DisplSideStereOrTopbStereo & " " & vbCrLf & " " & My.Resources.WorldTexts.wttUcAltChangStereXparallax & " " & vbCrLf & " " & My.Resources.WorldTexts.wttUcAltResetStereXparallax & " " & vbCrLf
         ' Each report message is bracketed by msgEnds on both sides. The & operator copies the
         ' text msgEnds holds at the moment each line runs into the result.
+        msgEnds = " ::: "
         msgMatchCopiedFoldersTS = msgEnds & My.Resources.WorldTexts.wttUcFoldersTimeStampFromSourcFoldeWere & msgEnds
         msgMatchCopiedFoldersNames = msgEnds & My.Resources.WorldTexts.wttUcFoldersNamesFromSourcFoldeWereCopied & msgEnds
         msgCopiedOnlyInFolders = msgEnds & My.Resources.WorldTexts.wttUcFoldersOnlyInSourcFoldeWereCopied & msgEnds
@@ -183,7 +184,6 @@ Partial Friend Class Form1
         msgFindFoldersNamesDupMerged = msgEnds & My.Resources.WorldTexts.wttUcDuplicateNameFoldeWereMergeInteractively & msgEnds
         msgFindFoldersRemoveSuffixes = msgEnds & My.Resources.WorldTexts.wttUcFolderSuffiDupWereRemoved & msgEnds
         msgFindFoldersRestoreDups = msgEnds & My.Resources.WorldTexts.wttUcDuplicateFilesWereRestoToTheirOriginal & msgEnds
-        msgEnds = " ::: "
         ' The duplicate-folder suffixes differ only in the marker after "(": "=" for same-name
         ' folders and "~" for similar-name folders. The word inside comes from the resources, so
         ' the full suffix text depends on the language active when this runs.

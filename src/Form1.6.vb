@@ -22,7 +22,7 @@ Partial Friend Class Form1
 	Inherits System.Windows.Forms.Form
 	
 	
-	Private Sub Form1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Form1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Load
 		Dim lockWindowStatus As Boolean
         Dim x, y As Integer
 		
@@ -289,9 +289,12 @@ Partial Friend Class Form1
 
         ' Only the language part is tested, so "en-GB" also skips localizeApplication. That method
         ' resizes at its end, so the else branch resizes here to give English the same sizing.
+        ' The else branch also sets the idiom and culture name localizeApplication gives English.
         If SettingsFrm.appCultureName.Split("-"c)(0) <> "en" Then
             localizeApplication(SettingsFrm.appCultureName, False)
         Else
+            appIdiom = "English"
+            appCultureName = IdiomsCulturesNames(appIdiom)
             resizeFormsWithText()
             resizeControlsWithText()
         End If

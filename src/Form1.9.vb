@@ -91,7 +91,7 @@ Partial Friend Class Form1
 
     End Function
 
-    Private Sub Form1_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Form1_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         'prevent closing with active tasks or display a message to ask for confirmation
         Dim Cancel As Boolean = eventArgs.Cancel
         Dim UnloadMode As System.Windows.Forms.CloseReason = eventArgs.CloseReason
@@ -118,7 +118,7 @@ Partial Friend Class Form1
         eventArgs.Cancel = Cancel
     End Sub
 
-    Private Sub Form1_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub Form1_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         'save the last text (if modified and if visible)
         'since when is visible, is the current view, that is the prefered
         If TextBox1.Visible AndAlso TextBox1.Modified Then
@@ -295,7 +295,7 @@ Partial Friend Class Form1
 
     End Sub
 
-    Private Sub Form1_Move(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Move
         If modeMiniMode Then
             ' A minimized window reports a location far into negative coordinates, so negative Y
             ' values are not stored as the mini-mode location.
@@ -327,17 +327,17 @@ Partial Friend Class Form1
 
     End Sub
 
-    Private Sub Form1_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form1_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
         ' userResize is True only between ResizeBegin and ResizeEnd, which happen during a user
         ' drag. Form1_Resize uses it to tell user resizing apart from resizing done in code.
         userResize = True
     End Sub
 
-    Private Sub Form1_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form1_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
         userResize = False
     End Sub
 
-    Private Sub Form1_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form1_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         If Me.Visible Then
             ' Unlike Form1_Resize, this resizes the art on every size change while the form is
             ' visible.
@@ -350,7 +350,7 @@ Partial Friend Class Form1
 
     End Sub
 
-    Private Sub Form1_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Form1_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Resize
 
         If Me.Visible Then
             If showArtImage AndAlso userResize Then 'fired also while adjusting taskbar placing inside systray

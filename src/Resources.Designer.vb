@@ -3,26 +3,24 @@ Option Explicit On
 
 Imports System
 
+Namespace My.Resources
+
 '''<summary>
 '''  A strongly-typed resource class, for looking up localized strings, etc.
 '''</summary>
 <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "16.0.0.0"),  _
  Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
-Friend Class Resources
+Friend Module Resources
 
-    Private Shared resourceMan As Global.System.Resources.ResourceManager
+    Private resourceMan As Global.System.Resources.ResourceManager
 
-    Private Shared resourceCulture As Global.System.Globalization.CultureInfo
-
-    Friend Sub New()
-        MyBase.New()
-    End Sub
+    Private resourceCulture As Global.System.Globalization.CultureInfo
 
     '''<summary>
     '''  Returns the cached ResourceManager instance used by this class.
     '''</summary>
     <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
-    Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+    Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
         Get
             If Object.ReferenceEquals(resourceMan, Nothing) Then
                 Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("EasyMediaSelection.Resources", GetType(Resources).Assembly)
@@ -37,7 +35,7 @@ Friend Class Resources
     '''  resource lookups using this strongly typed resource class.
     '''</summary>
     <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
-    Friend Shared Property Culture() As Global.System.Globalization.CultureInfo
+    Friend Property Culture() As Global.System.Globalization.CultureInfo
         Get
             Return resourceCulture
         End Get
@@ -49,7 +47,7 @@ Friend Class Resources
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Logo3D() As System.Drawing.Bitmap
+    Friend ReadOnly Property Logo3D() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Logo3D", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -59,7 +57,7 @@ Friend Class Resources
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Icon similar to (Icon).
     '''</summary>
-    Friend Shared ReadOnly Property TB_Mode() As System.Drawing.Icon
+    Friend ReadOnly Property TB_Mode() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("TB_Mode", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -69,7 +67,7 @@ Friend Class Resources
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Icon similar to (Icon).
     '''</summary>
-    Friend Shared ReadOnly Property TB_Next() As System.Drawing.Icon
+    Friend ReadOnly Property TB_Next() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("TB_Next", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -79,7 +77,7 @@ Friend Class Resources
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Icon similar to (Icon).
     '''</summary>
-    Friend Shared ReadOnly Property TB_Pause() As System.Drawing.Icon
+    Friend ReadOnly Property TB_Pause() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("TB_Pause", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -89,7 +87,7 @@ Friend Class Resources
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Icon similar to (Icon).
     '''</summary>
-    Friend Shared ReadOnly Property TB_Play() As System.Drawing.Icon
+    Friend ReadOnly Property TB_Play() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("TB_Play", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -99,7 +97,7 @@ Friend Class Resources
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Icon similar to (Icon).
     '''</summary>
-    Friend Shared ReadOnly Property TB_Prev() As System.Drawing.Icon
+    Friend ReadOnly Property TB_Prev() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("TB_Prev", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -109,7 +107,7 @@ Friend Class Resources
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Icon similar to (Icon).
     '''</summary>
-    Friend Shared ReadOnly Property TB_Stop() As System.Drawing.Icon
+    Friend ReadOnly Property TB_Stop() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("TB_Stop", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -119,7 +117,7 @@ Friend Class Resources
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Icon similar to (Icon).
     '''</summary>
-    Friend Shared ReadOnly Property Undo_Bl() As System.Drawing.Icon
+    Friend ReadOnly Property Undo_Bl() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("Undo_Bl", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -129,7 +127,7 @@ Friend Class Resources
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Icon similar to (Icon).
     '''</summary>
-    Friend Shared ReadOnly Property Undo_Gr() As System.Drawing.Icon
+    Friend ReadOnly Property Undo_Gr() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("Undo_Gr", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -139,10 +137,12 @@ Friend Class Resources
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Icon similar to (Icon).
     '''</summary>
-    Friend Shared ReadOnly Property Undo_Wi() As System.Drawing.Icon
+    Friend ReadOnly Property Undo_Wi() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("Undo_Wi", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
         End Get
     End Property
-End Class
+End Module
+
+End Namespace
