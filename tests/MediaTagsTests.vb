@@ -3,9 +3,9 @@ Imports EasyMediaSelection.MediaTags
 Public Class MediaTagsTests
 
     Private Shared Function id3Frame(id As String, text As String) As Byte()
-        Dim body As Byte() = Text.Encoding.GetEncoding(28591).GetBytes(text)
+        Dim body As Byte() = System.Text.Encoding.GetEncoding(28591).GetBytes(text)
         Dim size As Integer = body.Length + 1
-        Dim res As New List(Of Byte)(Text.Encoding.ASCII.GetBytes(id))
+        Dim res As New List(Of Byte)(System.Text.Encoding.ASCII.GetBytes(id))
         res.AddRange({CByte(size >> 24), CByte((size >> 16) And 255), CByte((size >> 8) And 255), CByte(size And 255), 0, 0, 0})
         res.AddRange(body)
         Return res.ToArray
@@ -18,7 +18,7 @@ Public Class MediaTagsTests
         frames.AddRange(id3Frame("TALB", album))
         frames.AddRange(New Byte(63) {})
         Dim size As Integer = frames.Count
-        Dim data As New List(Of Byte)(Text.Encoding.ASCII.GetBytes("ID3"))
+        Dim data As New List(Of Byte)(System.Text.Encoding.ASCII.GetBytes("ID3"))
         data.AddRange({3, 0, 0, CByte((size >> 21) And 127), CByte((size >> 14) And 127), CByte((size >> 7) And 127), CByte(size And 127)})
         data.AddRange(frames)
         ' MPEG-1 Layer III, 128 kbit/s, 44.1 kHz frames after the tag.
