@@ -61,8 +61,9 @@ Namespace Global.Microsoft.Web.WebView2.WinForms
                 ' what is shown is kept in Text
                 Dim shown As String = value.OriginalString
                 Try
-                    ' a local file without NUL bytes at its start is text (or HTML): its text is shown
-                    If value.IsFile AndAlso File.Exists(value.LocalPath) Then
+                    ' a local file, not a PDF, without NUL bytes at its start is text (or HTML): its
+                    ' text is shown
+                    If value.IsFile AndAlso File.Exists(value.LocalPath) AndAlso LCase(Path.GetExtension(value.LocalPath)) <> ".pdf" Then
                         Dim bytes As Byte() = File.ReadAllBytes(value.LocalPath)
                         If Array.IndexOf(bytes, CByte(0), 0, Math.Min(bytes.Length, 8192)) < 0 Then
                             shown &= vbCrLf & vbCrLf & System.Text.Encoding.UTF8.GetString(bytes)
