@@ -329,6 +329,8 @@ Partial Friend Class Form1
 
         Select Case cmdsItem.Name
             Case "idiomslist"
+                ' Opening the menu selects the current idiom (cmdsMainForm_Opening): nothing to change.
+                If cmdsItem.Text = appIdiom Then Exit Sub
                 cmdsItem.GetCurrentParent.Hide()
 
                 ' The language change takes effect when the combo box loses focus. The owner item
@@ -574,10 +576,10 @@ Partial Friend Class Form1
             Case eFileProcAction.peNameLabelChange
 
             ' After a crop undo the source folder is deleted when empty, but never when it is the
-            ' input or output root. Paths are compared lowercased.
+            ' input or output root. Paths are compared lowercased; the folder keeps its own case.
             Case eFileProcAction.peNameCropping
-                Dim fileFolderCheck As String = Path.GetDirectoryName(iParsProc.fromFullName).ToLower()
-                Dim folderOK As Boolean = (fileFolderCheck = folderInPath.ToLower() OrElse fileFolderCheck = folderOutPath.ToLower())
+                Dim fileFolderCheck As String = Path.GetDirectoryName(iParsProc.fromFullName)
+                Dim folderOK As Boolean = (fileFolderCheck.ToLower() = folderInPath.ToLower() OrElse fileFolderCheck.ToLower() = folderOutPath.ToLower())
                 If Not folderOK Then
                     If filesOnFolderCount(fileFolderCheck) < 1 Then
                         Try
