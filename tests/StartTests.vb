@@ -15,4 +15,19 @@ Public Class StartTests
         Assert.Contains("3", frame3)
         Assert.All(app.Run(Function() {app.Form.cmdBtn1.Text, app.Form.Frame1.Text, app.Form.Option1.Text, app.Form.cmdRename.Text}), Sub(t) Assert.False(String.IsNullOrWhiteSpace(t)))
     End Sub
+
+    <Fact>
+    Public Sub TheAboutBoxOpensWithTheProgramsNameAndVersion()
+        Dim about = app.Run(Function()
+                                Dim f = EasyMediaSelection.My.MyProject.Forms.AboutBox
+                                f.Show()
+                                Return f
+                            End Function)
+        Try
+            Assert.Equal("Easy Media Selection", app.Run(Function() about.LabelProductName.Text))
+            Assert.Contains("1.0.0.0", app.Run(Function() about.LabelVersion.Text))
+        Finally
+            app.Run(Sub() about.Hide())
+        End Try
+    End Sub
 End Class
