@@ -21,6 +21,10 @@ Public Class AppFixture
             MediaTagsTests.writeMp3(Path.Combine(Music, n & ".mp3"), "Song " & n, "Artist " & n, "Album")
         Next
         File.WriteAllText(Path.Combine(Music, "notes.txt"), "not music")
+        File.WriteAllBytes(Path.Combine(Music, "clip.mp4"), New Byte(1023) {})
+        Using bmp As New Drawing.Bitmap(64, 48)
+            bmp.Save(Path.Combine(Music, "photo.png"), Drawing.Imaging.ImageFormat.Png)
+        End Using
         ' The destination defaults to the user's music folder, which Windows always has.
         Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.MyMusic))
         Dim ready As New ManualResetEventSlim
