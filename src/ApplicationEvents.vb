@@ -11,6 +11,15 @@ Namespace My
             Me.MainForm = Global.EasyMediaSelection.Form1
         End Sub
 
+        ''' <summary>
+        ''' Shows an error no handler caught with the texts Form1 loads for it (myAppError*), which
+        ''' blame a file or folder outside the program, and lets the program go on.
+        ''' </summary>
+        Private Sub MyApplication_UnhandledException(sender As Object, e As ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
+            MsgBox(Form1.myAppErrorLabel & vbCrLf & vbCrLf & Form1.myAppErrorReason & vbCrLf & vbCrLf & e.Exception.Message, MsgBoxStyle.Critical, Form1.myAppErrorTitle)
+            e.ExitApplication = False
+        End Sub
+
     End Class
 
 End Namespace

@@ -274,7 +274,7 @@ Partial Friend Class Form1
             ' Must run before refreshAppTitle, because number-key selection alone still forces the
             ' selection caption.
             useNumKeysAsSelector = False
-            updateFullscreenMediaLabels()
+            updateFullscreenMediaLabels(lastMediaFilePath, lastMediaFileName, lastMediaFileDetails)
         End If
         refreshAppTitle()
 
@@ -384,7 +384,7 @@ Partial Friend Class Form1
 
             changeFormVisibility(Me)
             MinimumSize = lastForm1MinSize
-            adjustShowArtMode()
+            adjustShowArtMode(False)
             chkTreeAllFiles.Visible = True
 
         Else
@@ -434,7 +434,7 @@ Partial Friend Class Form1
             PanelForPDF.Location = New Point(0, 0)
             PanelForBrowser.Location = New Point(0, 0)
 
-            adjustShowArtMode()
+            adjustShowArtMode(False)
 
             formBorderHidden = lastMiniModeBorderHidden
             If formBorderHidden Then formHideBorder()

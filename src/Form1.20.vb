@@ -31,7 +31,7 @@ Partial Friend Class Form1
         ' renames backwards. Images and videos follow the current type, both in auto mode.
         Dim withImages As Boolean = operMode = "i" OrElse autoModeState
         Dim withVideos As Boolean = operMode = "v" OrElse autoModeState
-        Dim videoExts As List(Of String) = Split(videoFilesTypes.Replace("*", ""), ";").Where(Function(x) x <> ".srt" AndAlso InStr(";" & video3DFilesTypes & ";", ";*" & x & ";") = 0).ToList
+        Dim videoExts As List(Of String) = Split(videoFilesTypes.Replace("*", ""), ";").Where(Function(x) x <> ".srt").ToList
         If procPars.actionType = 0 Then
             extsToChange = New Dictionary(Of String, String) From {{".jps", ".jpe"}}
             rxtsToChange = New Dictionary(Of String, String) From {{".jpe", ".jps"}}
@@ -45,7 +45,8 @@ Partial Friend Class Form1
                           Select Case procPars.actionType
                               Case 0, 1
                                   If (procPars.actionType = 0 OrElse withImages) AndAlso extsToChange.ContainsKey(ext) Then Return baseName & extsToChange(ext)
-                                  If procPars.actionType = 1 AndAlso withVideos AndAlso videoExts.Contains(ext) Then
+                                  ' Extensions that are 3D already (.mp4s, .m2ts, ...) keep their name.
+                                  If procPars.actionType = 1 AndAlso withVideos AndAlso videoExts.Contains(ext) AndAlso InStr(";" & video3DFilesTypes & ";", ";*" & ext & ";") = 0 Then
                                       Dim is3D As Boolean = LCase(Path.GetExtension(baseName)) = ".s"
                                       If Not reallyMove AndAlso Not is3D Then Return baseName & ".S" & Path.GetExtension(fileShortName)
                                       If reallyMove AndAlso is3D Then Return Path.GetFileNameWithoutExtension(baseName) & Path.GetExtension(fileShortName)

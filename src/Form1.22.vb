@@ -492,6 +492,7 @@ Partial Friend Class Form1
             If pars.matchNoneCount(1) > 0 Then fFileRep &= ttUcFilesOnlyInDestiFolder & " :  " & CStr(pars.matchNoneCount(1)) & vbNewLine
             If pars.failFileRenCount > 0 Then fFileRep &= ttUcFilesRenamErrors & " :  " & CStr(pars.failFileRenCount) & vbNewLine
             If pars.failFileCopyCount > 0 Then fFileRep &= ttUcFilesCopyErrors & " :  " & CStr(pars.failFileCopyCount) & vbNewLine
+            If pars.failFileNotInParentCount > 0 Then fFileRep &= ttUcFilesNotInParent & " :  " & CStr(pars.failFileNotInParentCount) & vbNewLine
             If pars.failFileCopyTimeCount > 0 Then fFileRep &= ttUcFilesTimeStampCopyErrors & " :  " & CStr(pars.failFileCopyTimeCount) & vbNewLine
             If pars.failFileDelCount > 0 Then fFileRep &= ttUcFilesDeletErrors & " :  " & CStr(pars.failFileDelCount) & vbNewLine
 

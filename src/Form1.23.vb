@@ -262,7 +262,8 @@ Partial Class Form1
                     End If
 
                     Dim drCurrNext As sFolderWithPath
-                    Dim drCurrHere As sFolderWithPath = arrFoldsNew(0)
+                    ' The ignore words can leave no folder at all; the loop below then does not run.
+                    Dim drCurrHere As sFolderWithPath = If(arrFoldsNew.Count > 0, arrFoldsNew(0), Nothing)
 
                     ' A run of three equal names gives two chained pairs, second to first and
                     ' third to second, and the count rises by 2. fFrom gets the later folder and
@@ -677,8 +678,6 @@ Partial Class Form1
             Dim failfileCount As Integer = 0
 
             '-- Get All Files in Folder --'
-
-            repListToWrite.Clear()
 
             '-- Initialize Report Lines --'
 

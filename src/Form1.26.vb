@@ -409,7 +409,7 @@ Partial Friend Class Form1
         ' An art image on screen suppresses the details overlay.
         If modeShowMediaDetails AndAlso Not showArtImage AndAlso (fullScreenState OrElse (modeMiniMode)) Then
             If updateFirst Then
-                updateFullscreenMediaLabels()
+                updateFullscreenMediaLabels(lastMediaFilePath, lastMediaFileName, lastMediaFileDetails)
             End If
 
             Dim showOnScreen2 As Boolean = modeOnlyMedia3D AndAlso ((operMode = "i" AndAlso fullScreenMode = 3 AndAlso mode3DImage) OrElse (operMode = "v" AndAlso fullScreenMode = 2))

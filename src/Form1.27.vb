@@ -772,7 +772,7 @@ Partial Class Form1
     ' The three updates run one after another on the UI thread, each waiting for the one before
     ' it.
     Me.Invoke(New delegSub0par(AddressOf updateTooltipFolderOut))
-    Me.Invoke(New delegSub0par(AddressOf updateFullscreenMediaLabels))
+    Me.Invoke(New delegSub0par(Sub() updateFullscreenMediaLabels(lastMediaFilePath, lastMediaFileName, lastMediaFileDetails)))
     Me.Invoke(New delegSub0par(AddressOf refreshTreeListOut))
   End Sub
 

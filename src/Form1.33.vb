@@ -209,7 +209,7 @@ Partial Class Form1
         Dim msgText As String = ""
         msgText = ttUcCreateASnapsInHtmlOfThe & vbCrLf & vbCrLf &
         ttUcFilesTypes & " :  " & If(allFiles, ttUcAllFiles, getCurTypeWord(True, True)) & vbCrLf & vbCrLf &
-        ttUcTheSnapsWillBeCreatInFolder & docsFolder & pDSc & reportsDocsFolder & "'" & vbCrLf &
+        ttUcTheSnapsWillBeCreatInFolder & pDSc & reportsDocsFolder & "'" & vbCrLf &
         kShift & "+ :  " & ttUcCreateInTheSelecFolder & vbCrLf & vbCrLf &
         kCtrl & "+ :  " & ttUcShowOnlyFilesAndFoldeNames & vbCrLf &
         kAlt & "+  :  " & ttUcOverwriteExistSnapshot & vbCrLf & vbCrLf &

@@ -12,8 +12,8 @@ Partial Friend Class Form1
         Win8ver = New Version(6, 2)
         Win10ver = New Version(10, 0)
 
-        ' The designer reads the ttd captions, so they are loaded first. The other texts (tt*, k*,
-        ' actionNames, the culture tables) are read from Load on, in every language.
+        ' The designer reads the ttd captions, so they are loaded first. localizeTexts gives the
+        ' other texts (tt*, k*, actionNames, the culture tables) that Load reads in every language.
         localizeTextsDesigner()
         localizeTexts()
 
@@ -188,7 +188,6 @@ Partial Friend Class Form1
     ''' </summary>
     Private Sub findMediaType(ByVal fullName As String, ByRef newMode As String)
         Dim fileExt As String = "*" & LCase(IO.Path.GetExtension(fullName))
-        If fileExt = "*" Then Exit Sub
         ' The order is that of predominantTypeInFolder.
         Select Case True
             Case Split(musicFilesTypes, ";").Contains(fileExt)

@@ -107,11 +107,11 @@ Partial Friend Class Form1
 #Region " Layout Area "
 
     ''' <summary>
-    ''' Full-screen mode 1. The media fill the form above a bottom strip as high as Frame4; the
-    ''' strip holds Frame2, the folder and layout buttons and, at the right, Frame4. The list is a
-    ''' column of rightListWidth on the right (above Frame4 in selection mode), or keeps its
-    ''' windowed size in the bottom-left corner over the media. selectionChanged (only Frame4
-    ''' shown or hidden) leaves the media as they are.
+    ''' Full-screen mode 1. The media fill the form above a bottom strip as high as Frame4, which
+    ''' holds Frame2, the folder and layout buttons and, in selection mode, Frame4 at the right.
+    ''' The list is either a column of rightListWidth on the right, above Frame4 in selection mode,
+    ''' or the rest of the strip. selectionChanged (Frame4 shown or hidden) leaves the media as
+    ''' they are.
     ''' </summary>
     Private Sub adjMode1Layout(Optional ByVal selectionChanged As Boolean = False)
         If rightListWidth < minListWidth Then rightListWidth = minListWidth
@@ -139,33 +139,33 @@ Partial Friend Class Form1
             PanelForBrowser.Size = Image1.Size
         End If
 
-        If showListOnRight Then
-            Frame3.Location = New Point(mediaWidth, 0)
-            Frame3.Size = New Size(rightListWidth, If(modeSelect, stripTop, Me.Height))
-        Else
-            Frame3.Size = lastFrame3Size
-            Frame3.Location = New Point(0, stripTop - Frame3.Height)
-        End If
-        Frame3.BringToFront()
-        lastMode1Frame3Size = Frame3.Size
-        lastMode1Frame3Loc = Frame3.Location
-
-        Frame4.Location = New Point(Me.Width - Frame4.Width, stripTop)
         Frame2.Location = New Point(0, stripTop + (Frame4.Height - Frame2.Height) \ 2)
+        Frame4.Location = New Point(Me.Width - Frame4.Width, stripTop)
 
-        ' The buttons follow Frame2 in the strip, each as big as the previous-folder button.
-        Dim btnLeft As Integer = Frame2.Right + 5
-        For Each btn As Button In {cmdPrevFold, cmdNextFold, cmdMode1ToggleLayout, cmdMode1DecListWidth, cmdMode1IncListWidth}
-            btn.Size = cmdPrevFold.Size
-            btn.Location = New Point(btnLeft, stripTop + (Frame4.Height - btn.Height) \ 2)
-            btnLeft += btn.Width
-            btn.BringToFront()
-        Next
+        ' The buttons follow Frame2 in the strip, each as big as the previous-folder button. The
+        ' list width buttons are there only with the list on the right.
         cmdPrevFold.Visible = True
         cmdNextFold.Visible = True
         cmdMode1ToggleLayout.Visible = True
         cmdMode1DecListWidth.Visible = showListOnRight
         cmdMode1IncListWidth.Visible = showListOnRight
+        Dim btnLeft As Integer = Frame2.Right + 5
+        For Each btn As Button In If(showListOnRight, {cmdPrevFold, cmdNextFold, cmdMode1ToggleLayout, cmdMode1DecListWidth, cmdMode1IncListWidth}, {cmdPrevFold, cmdNextFold, cmdMode1ToggleLayout})
+            btn.Size = cmdPrevFold.Size
+            btn.Location = New Point(btnLeft, stripTop + (Frame4.Height - btn.Height) \ 2)
+            btnLeft += btn.Width
+            btn.BringToFront()
+        Next
+
+        If showListOnRight Then
+            Frame3.Location = New Point(mediaWidth, 0)
+            Frame3.Size = New Size(rightListWidth, If(modeSelect, stripTop, Me.Height))
+        Else
+            Frame3.Location = New Point(btnLeft + 5, stripTop)
+            Frame3.Size = New Size(If(modeSelect, Frame4.Left, Me.Width) - Frame3.Left, Frame4.Height)
+        End If
+        lastMode1Frame3Size = Frame3.Size
+        lastMode1Frame3Loc = Frame3.Location
     End Sub
 
     ''' <summary>

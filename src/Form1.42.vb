@@ -415,7 +415,13 @@ Partial Friend Class Form1
             If rowState(i) = 0 Then item.ForeColor = notEnableForeColor
             list.Items.Add(item)
         Next
-        list.AutoResizeColumns(If(list.Items.Count > 0, ColumnHeaderAutoResizeStyle.ColumnContent, ColumnHeaderAutoResizeStyle.HeaderSize))
+        ' Each column is as wide as its widest text, header included.
+        For Each col As ColumnHeader In list.Columns
+            col.AutoResize(ColumnHeaderAutoResizeStyle.ColumnContent)
+            Dim contentWidth As Integer = col.Width
+            col.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
+            If col.Width < contentWidth Then col.Width = contentWidth
+        Next
         list.EndUpdate()
 
         Dim countText As String = " " & ttUcFiles & ": " & filesCount

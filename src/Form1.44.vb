@@ -53,6 +53,8 @@ Partial Friend Class Form1
         '-= Files =-
         If ProcFiles Then
             Dim tagsList As New List(Of String)
+            Dim given As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+            Dim freed As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
             repList.Add(reportMainBreakLine)
             repList.Add(" " & ttUcFilesToRename)
             repList.Add("")
@@ -96,17 +98,22 @@ Partial Friend Class Form1
                     End If
                     pars.filesToRename += 1
                     ' A name that differs only by case is the same file, not a clash.
-                    If LCase(fileNew) <> LCase(fileOld) AndAlso (File.Exists(fileNew) OrElse Directory.Exists(fileNew)) Then
-                        getNoCollisionItemName(newFolder, newName, 0)
-                        fileNew = newFolder.TrimEnd(pDSc) & pDSc & newName
-                        pars.conflictsResolved += 1
+                    If LCase(fileNew) <> LCase(fileOld) Then
+                        Dim freeNew As String = freeOrgName(fileNew, False, given, freed)
+                        If freeNew <> fileNew Then pars.conflictsResolved += 1
+                        fileNew = freeNew
+                        newName = Path.GetFileName(fileNew)
                     End If
+                    given.Add(fileNew)
+                    freed.Add(fileOld)
                     If DoReport Then
                         repList.Add(fileOld)
                         repList.Add(spcsFile & "-> " & fileNew)
                     End If
                     If PreviewOnly Then Continue For
-                    If LCase(Path.GetFileName(fileOld)) = LCase(selectedFile) Then Invoke(New delegSub0par(AddressOf closeMedia))
+                    ' Only the source folder holds the selected file.
+                    Dim isSelected As Boolean = folder = pars.fromDirectory AndAlso LCase(Path.GetFileName(fileOld)) = LCase(selectedFile)
+                    If isSelected Then Invoke(New delegSub0par(AddressOf closeMedia))
                     Dim done As Boolean = False
                     Try
                         If Not Directory.Exists(newFolder) Then Directory.CreateDirectory(newFolder)
@@ -119,7 +126,7 @@ Partial Friend Class Form1
                     End Try
                     If done Then
                         If newFolder = folder Then pars.filesRenamed += 1 Else pars.filesMoved += 1
-                        If LCase(Path.GetFileName(fileOld)) = LCase(selectedFile) AndAlso newFolder = folder Then selectedFile = newName
+                        If isSelected AndAlso newFolder = folder Then selectedFile = newName
                     Else
                         pars.accessErrors += 1
                         If DoReport Then repList.Add(spcsFile & ttLcFileAccesError)
@@ -155,14 +162,17 @@ Partial Friend Class Form1
                 End If
             Next
             sortlist.Sort(New icompFoldersByDepthDescByPath)
+            Dim given As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+            Dim freed As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
             For Each oneEntry In sortlist
                 pars.foldersToRename += 1
-                Dim newName As String = Path.GetFileName(oneEntry.path1)
-                If LCase(oneEntry.path1) <> LCase(oneEntry.path0) AndAlso (File.Exists(oneEntry.path1) OrElse Directory.Exists(oneEntry.path1)) Then
-                    getNoCollisionItemName(Path.GetDirectoryName(oneEntry.path1), newName, 0, True)
-                    oneEntry.path1 = Path.GetDirectoryName(oneEntry.path1).TrimEnd(pDSc) & pDSc & newName
-                    pars.conflictsResolved += 1
+                If LCase(oneEntry.path1) <> LCase(oneEntry.path0) Then
+                    Dim freeNew As String = freeOrgName(oneEntry.path1, True, given, freed)
+                    If freeNew <> oneEntry.path1 Then pars.conflictsResolved += 1
+                    oneEntry.path1 = freeNew
                 End If
+                given.Add(oneEntry.path1)
+                freed.Add(oneEntry.path0)
                 If DoReport Then
                     repList.Add(oneEntry.path0)
                     repList.Add(spcsFile & "-> " & oneEntry.path1)
@@ -265,14 +275,15 @@ Partial Friend Class Form1
             For Each trackWord In My.Resources.WorldTexts.wttUcTrackPistaPisteFaixaTitelTraccia.Split(" "c)
                 If trackWord <> "" Then name = Regex.Replace(name, "^" & Regex.Escape(trackWord) & "[\s_.-]*(?=\d)", "", RegexOptions.IgnoreCase)
             Next
-            Dim m As Match = Regex.Match(name, "^(\d+)[\s_.-]*(.+)$")
+            Dim m As Match = Regex.Match(name, "^(\d+)(?!\d)[\s_.-]*(.+)$")
             If m.Success Then name = m.Groups(1).Value & pars.procNumSep(1) & m.Groups(2).Value
         End If
         If pars.procProperCase(0) = "1" Then
             Dim except As String() = pars.procProperCase(1).ToLower.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
             Dim words As String() = name.Split(" "c)
+            ' The first word, and the first word after a lone hyphen ("01 - The Band"), keep the capital.
             For i = 0 To words.Length - 1
-                words(i) = If(i > 0 AndAlso except.Contains(words(i).ToLower), words(i).ToLower, getProperCase(words(i)))
+                words(i) = If(i > 0 AndAlso words(i - 1) <> "-" AndAlso except.Contains(words(i).ToLower), words(i).ToLower, getProperCase(words(i)))
             Next
             name = String.Join(" ", words)
         End If
@@ -290,6 +301,23 @@ Partial Friend Class Form1
         If pars.procUpperCase(0) = "1" Then Return ext.ToUpper
         If pars.procLowerCase(0) = "1" OrElse pars.procProperCase(0) = "1" Then Return ext.ToLower
         Return ext
+    End Function
+
+    ''' <summary>
+    ''' A free path for an item: taken are the names on disk that this run has not freed and the
+    ''' names this run has given, so a preview finds the same clashes as a real run. As in
+    ''' getNoCollisionItemName, "a.mp3" becomes "a (2).mp3", then "a (3).mp3".
+    ''' </summary>
+    Private Function freeOrgName(itemPath As String, isFolder As Boolean, given As HashSet(Of String), freed As HashSet(Of String)) As String
+        Dim title As String = If(isFolder, Path.GetFileName(itemPath), Path.GetFileNameWithoutExtension(itemPath))
+        Dim ext As String = If(isFolder, "", Path.GetExtension(itemPath))
+        Dim newPath As String = itemPath
+        Dim i As Integer = 1
+        While given.Contains(newPath) OrElse ((File.Exists(newPath) OrElse Directory.Exists(newPath)) AndAlso Not freed.Contains(newPath))
+            i += 1
+            newPath = Path.GetDirectoryName(itemPath).TrimEnd(pDSc) & pDSc & title & " (" & i & ")" & ext
+        End While
+        Return newPath
     End Function
 
     Private Shared Function matchesTypes(fileName As String, types As String) As Boolean

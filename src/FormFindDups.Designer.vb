@@ -30,6 +30,7 @@ Partial Class FormFindDups
         Me.RadioButtonFoldSuffix = New System.Windows.Forms.RadioButton()
         Me.RadioButtonFoldMerge = New System.Windows.Forms.RadioButton()
         Me.RadioButtonFoldRemoveSuffix = New System.Windows.Forms.RadioButton()
+        Me.LabelFoldRestore = New System.Windows.Forms.Label()
         Me.CheckBoxIgnoreFolders = New System.Windows.Forms.CheckBox()
         Me.TextBoxIgnoreFoldersWords = New System.Windows.Forms.TextBox()
         Me.GroupBoxFiles = New EasyMediaSelection.GroupBoxB()
@@ -66,8 +67,10 @@ Partial Class FormFindDups
         Me.GroupBoxFolders.Controls.Add(Me.RadioButtonFoldSuffix)
         Me.GroupBoxFolders.Controls.Add(Me.RadioButtonFoldMerge)
         Me.GroupBoxFolders.Controls.Add(Me.RadioButtonFoldRemoveSuffix)
+        Me.GroupBoxFolders.Controls.Add(Me.LabelFoldRestore)
         Me.GroupBoxFolders.Controls.Add(Me.CheckBoxIgnoreFolders)
         Me.GroupBoxFolders.Controls.Add(Me.TextBoxIgnoreFoldersWords)
+        Me.GroupBoxFolders.ForeColor = System.Drawing.Color.Black
         Me.GroupBoxFolders.Location = New System.Drawing.Point(12, 8)
         Me.GroupBoxFolders.Name = "GroupBoxFolders"
         Me.GroupBoxFolders.Size = New System.Drawing.Size(600, 246)
@@ -132,12 +135,20 @@ Partial Class FormFindDups
         Me.RadioButtonFoldRemoveSuffix.Text = "Remove all &suffixes (duplicate)"
         Me.RadioButtonFoldRemoveSuffix.UseVisualStyleBackColor = True
         '
+        'LabelFoldRestore
+        '
+        Me.LabelFoldRestore.AutoSize = True
+        Me.LabelFoldRestore.Location = New System.Drawing.Point(54, 182)
+        Me.LabelFoldRestore.Name = "LabelFoldRestore"
+        Me.LabelFoldRestore.TabIndex = 7
+        Me.LabelFoldRestore.Text = "Restore duplicate files to original folders"
+        '
         'CheckBoxIgnoreFolders
         '
         Me.CheckBoxIgnoreFolders.AutoSize = True
         Me.CheckBoxIgnoreFolders.Location = New System.Drawing.Point(34, 208)
         Me.CheckBoxIgnoreFolders.Name = "CheckBoxIgnoreFolders"
-        Me.CheckBoxIgnoreFolders.TabIndex = 7
+        Me.CheckBoxIgnoreFolders.TabIndex = 8
         Me.CheckBoxIgnoreFolders.Text = "Ignore"
         Me.CheckBoxIgnoreFolders.UseVisualStyleBackColor = True
         '
@@ -148,7 +159,7 @@ Partial Class FormFindDups
         Me.TextBoxIgnoreFoldersWords.Location = New System.Drawing.Point(120, 206)
         Me.TextBoxIgnoreFoldersWords.Name = "TextBoxIgnoreFoldersWords"
         Me.TextBoxIgnoreFoldersWords.Size = New System.Drawing.Size(460, 27)
-        Me.TextBoxIgnoreFoldersWords.TabIndex = 8
+        Me.TextBoxIgnoreFoldersWords.TabIndex = 9
         Me.TextBoxIgnoreFoldersWords.Text = ""
         '
         'GroupBoxFiles
@@ -163,10 +174,11 @@ Partial Class FormFindDups
         Me.GroupBoxFiles.Controls.Add(Me.CheckBoxDateBounds)
         Me.GroupBoxFiles.Controls.Add(Me.TextBoxDateMin)
         Me.GroupBoxFiles.Controls.Add(Me.TextBoxDateMax)
+        Me.GroupBoxFiles.ForeColor = System.Drawing.Color.Black
         Me.GroupBoxFiles.Location = New System.Drawing.Point(12, 262)
         Me.GroupBoxFiles.Name = "GroupBoxFiles"
         Me.GroupBoxFiles.Size = New System.Drawing.Size(600, 238)
-        Me.GroupBoxFiles.TabIndex = 9
+        Me.GroupBoxFiles.TabIndex = 10
         Me.GroupBoxFiles.TabStop = False
         Me.GroupBoxFiles.Text = " Duplicate files find options "
         '
@@ -177,7 +189,7 @@ Partial Class FormFindDups
         Me.CheckBoxFiles.CheckState = System.Windows.Forms.CheckState.Checked
         Me.CheckBoxFiles.Location = New System.Drawing.Point(14, 26)
         Me.CheckBoxFiles.Name = "CheckBoxFiles"
-        Me.CheckBoxFiles.TabIndex = 10
+        Me.CheckBoxFiles.TabIndex = 11
         Me.CheckBoxFiles.Text = "Fi&les"
         Me.CheckBoxFiles.UseVisualStyleBackColor = True
         '
@@ -188,7 +200,7 @@ Partial Class FormFindDups
         Me.CheckBoxSameSizeTimeName.CheckState = System.Windows.Forms.CheckState.Checked
         Me.CheckBoxSameSizeTimeName.Location = New System.Drawing.Point(34, 52)
         Me.CheckBoxSameSizeTimeName.Name = "CheckBoxSameSizeTimeName"
-        Me.CheckBoxSameSizeTimeName.TabIndex = 11
+        Me.CheckBoxSameSizeTimeName.TabIndex = 12
         Me.CheckBoxSameSizeTimeName.Text = "Same size, same modif. date UTC, same name"
         Me.CheckBoxSameSizeTimeName.UseVisualStyleBackColor = True
         '
@@ -199,7 +211,7 @@ Partial Class FormFindDups
         Me.CheckBoxSameSizeTime.CheckState = System.Windows.Forms.CheckState.Checked
         Me.CheckBoxSameSizeTime.Location = New System.Drawing.Point(34, 78)
         Me.CheckBoxSameSizeTime.Name = "CheckBoxSameSizeTime"
-        Me.CheckBoxSameSizeTime.TabIndex = 12
+        Me.CheckBoxSameSizeTime.TabIndex = 13
         Me.CheckBoxSameSizeTime.Text = "Same size, same modif. date U&TC, different name"
         Me.CheckBoxSameSizeTime.UseVisualStyleBackColor = True
         '
@@ -208,7 +220,7 @@ Partial Class FormFindDups
         Me.CheckBoxSameSizeName.AutoSize = True
         Me.CheckBoxSameSizeName.Location = New System.Drawing.Point(34, 104)
         Me.CheckBoxSameSizeName.Name = "CheckBoxSameSizeName"
-        Me.CheckBoxSameSizeName.TabIndex = 13
+        Me.CheckBoxSameSizeName.TabIndex = 14
         Me.CheckBoxSameSizeName.Text = "Same size, old&er modif. date UTC, same name"
         Me.CheckBoxSameSizeName.UseVisualStyleBackColor = True
         '
@@ -217,7 +229,7 @@ Partial Class FormFindDups
         Me.CheckBoxSameNameOnly.AutoSize = True
         Me.CheckBoxSameNameOnly.Location = New System.Drawing.Point(34, 130)
         Me.CheckBoxSameNameOnly.Name = "CheckBoxSameNameOnly"
-        Me.CheckBoxSameNameOnly.TabIndex = 14
+        Me.CheckBoxSameNameOnly.TabIndex = 15
         Me.CheckBoxSameNameOnly.Text = "&Different size, older modif. date UTC, same name"
         Me.CheckBoxSameNameOnly.UseVisualStyleBackColor = True
         '
@@ -226,7 +238,7 @@ Partial Class FormFindDups
         Me.CheckBoxIgnoreFiles.AutoSize = True
         Me.CheckBoxIgnoreFiles.Location = New System.Drawing.Point(34, 164)
         Me.CheckBoxIgnoreFiles.Name = "CheckBoxIgnoreFiles"
-        Me.CheckBoxIgnoreFiles.TabIndex = 15
+        Me.CheckBoxIgnoreFiles.TabIndex = 16
         Me.CheckBoxIgnoreFiles.Text = "Ign&ore files with names with"
         Me.CheckBoxIgnoreFiles.UseVisualStyleBackColor = True
         '
@@ -237,7 +249,7 @@ Partial Class FormFindDups
         Me.TextBoxIgnoreFilesWords.Location = New System.Drawing.Point(290, 162)
         Me.TextBoxIgnoreFilesWords.Name = "TextBoxIgnoreFilesWords"
         Me.TextBoxIgnoreFilesWords.Size = New System.Drawing.Size(290, 27)
-        Me.TextBoxIgnoreFilesWords.TabIndex = 16
+        Me.TextBoxIgnoreFilesWords.TabIndex = 17
         Me.TextBoxIgnoreFilesWords.Text = ""
         '
         'CheckBoxDateBounds
@@ -245,7 +257,7 @@ Partial Class FormFindDups
         Me.CheckBoxDateBounds.AutoSize = True
         Me.CheckBoxDateBounds.Location = New System.Drawing.Point(34, 198)
         Me.CheckBoxDateBounds.Name = "CheckBoxDateBounds"
-        Me.CheckBoxDateBounds.TabIndex = 17
+        Me.CheckBoxDateBounds.TabIndex = 18
         Me.CheckBoxDateBounds.Text = "Only files betw&een dates"
         Me.CheckBoxDateBounds.UseVisualStyleBackColor = True
         '
@@ -256,7 +268,7 @@ Partial Class FormFindDups
         Me.TextBoxDateMin.Location = New System.Drawing.Point(290, 196)
         Me.TextBoxDateMin.Name = "TextBoxDateMin"
         Me.TextBoxDateMin.Size = New System.Drawing.Size(140, 27)
-        Me.TextBoxDateMin.TabIndex = 18
+        Me.TextBoxDateMin.TabIndex = 19
         Me.TextBoxDateMin.Text = ""
         '
         'TextBoxDateMax
@@ -266,7 +278,7 @@ Partial Class FormFindDups
         Me.TextBoxDateMax.Location = New System.Drawing.Point(440, 196)
         Me.TextBoxDateMax.Name = "TextBoxDateMax"
         Me.TextBoxDateMax.Size = New System.Drawing.Size(140, 27)
-        Me.TextBoxDateMax.TabIndex = 19
+        Me.TextBoxDateMax.TabIndex = 20
         Me.TextBoxDateMax.Text = ""
         '
         'GroupBoxOptions
@@ -277,10 +289,11 @@ Partial Class FormFindDups
         Me.GroupBoxOptions.Controls.Add(Me.CheckBoxReport)
         Me.GroupBoxOptions.Controls.Add(Me.CheckBoxOverwrite)
         Me.GroupBoxOptions.Controls.Add(Me.CheckBoxPreview)
+        Me.GroupBoxOptions.ForeColor = System.Drawing.Color.Black
         Me.GroupBoxOptions.Location = New System.Drawing.Point(12, 508)
         Me.GroupBoxOptions.Name = "GroupBoxOptions"
         Me.GroupBoxOptions.Size = New System.Drawing.Size(600, 112)
-        Me.GroupBoxOptions.TabIndex = 20
+        Me.GroupBoxOptions.TabIndex = 21
         Me.GroupBoxOptions.TabStop = False
         Me.GroupBoxOptions.Text = " "
         '
@@ -291,7 +304,7 @@ Partial Class FormFindDups
         Me.CheckBoxSubFolders.CheckState = System.Windows.Forms.CheckState.Checked
         Me.CheckBoxSubFolders.Location = New System.Drawing.Point(14, 24)
         Me.CheckBoxSubFolders.Name = "CheckBoxSubFolders"
-        Me.CheckBoxSubFolders.TabIndex = 21
+        Me.CheckBoxSubFolders.TabIndex = 22
         Me.CheckBoxSubFolders.Text = "&Include all subfolders"
         Me.CheckBoxSubFolders.UseVisualStyleBackColor = True
         '
@@ -300,7 +313,7 @@ Partial Class FormFindDups
         Me.CheckBoxAllFileTypes.AutoSize = True
         Me.CheckBoxAllFileTypes.Location = New System.Drawing.Point(14, 50)
         Me.CheckBoxAllFileTypes.Name = "CheckBoxAllFileTypes"
-        Me.CheckBoxAllFileTypes.TabIndex = 22
+        Me.CheckBoxAllFileTypes.TabIndex = 23
         Me.CheckBoxAllFileTypes.Text = "All &file types"
         Me.CheckBoxAllFileTypes.UseVisualStyleBackColor = True
         '
@@ -309,7 +322,7 @@ Partial Class FormFindDups
         Me.CheckBoxNoMessage.AutoSize = True
         Me.CheckBoxNoMessage.Location = New System.Drawing.Point(14, 76)
         Me.CheckBoxNoMessage.Name = "CheckBoxNoMessage"
-        Me.CheckBoxNoMessage.TabIndex = 23
+        Me.CheckBoxNoMessage.TabIndex = 24
         Me.CheckBoxNoMessage.Text = "No &message"
         Me.CheckBoxNoMessage.UseVisualStyleBackColor = True
         '
@@ -320,7 +333,7 @@ Partial Class FormFindDups
         Me.CheckBoxReport.CheckState = System.Windows.Forms.CheckState.Checked
         Me.CheckBoxReport.Location = New System.Drawing.Point(300, 24)
         Me.CheckBoxReport.Name = "CheckBoxReport"
-        Me.CheckBoxReport.TabIndex = 24
+        Me.CheckBoxReport.TabIndex = 25
         Me.CheckBoxReport.Text = "Create &report"
         Me.CheckBoxReport.UseVisualStyleBackColor = True
         '
@@ -329,7 +342,7 @@ Partial Class FormFindDups
         Me.CheckBoxOverwrite.AutoSize = True
         Me.CheckBoxOverwrite.Location = New System.Drawing.Point(300, 50)
         Me.CheckBoxOverwrite.Name = "CheckBoxOverwrite"
-        Me.CheckBoxOverwrite.TabIndex = 25
+        Me.CheckBoxOverwrite.TabIndex = 26
         Me.CheckBoxOverwrite.Text = "O&verwrite"
         Me.CheckBoxOverwrite.UseVisualStyleBackColor = True
         '
@@ -340,7 +353,7 @@ Partial Class FormFindDups
         Me.CheckBoxPreview.CheckState = System.Windows.Forms.CheckState.Checked
         Me.CheckBoxPreview.Location = New System.Drawing.Point(300, 76)
         Me.CheckBoxPreview.Name = "CheckBoxPreview"
-        Me.CheckBoxPreview.TabIndex = 26
+        Me.CheckBoxPreview.TabIndex = 27
         Me.CheckBoxPreview.Text = "&Preview only"
         Me.CheckBoxPreview.UseVisualStyleBackColor = True
         '
@@ -349,7 +362,7 @@ Partial Class FormFindDups
         Me.ButtonProcess.Location = New System.Drawing.Point(12, 632)
         Me.ButtonProcess.Name = "ButtonProcess"
         Me.ButtonProcess.Size = New System.Drawing.Size(220, 38)
-        Me.ButtonProcess.TabIndex = 27
+        Me.ButtonProcess.TabIndex = 28
         Me.ButtonProcess.Text = "Process d&uplicates"
         Me.ButtonProcess.UseVisualStyleBackColor = True
         '
@@ -358,7 +371,7 @@ Partial Class FormFindDups
         Me.ButtonViewReport.Location = New System.Drawing.Point(244, 632)
         Me.ButtonViewReport.Name = "ButtonViewReport"
         Me.ButtonViewReport.Size = New System.Drawing.Size(160, 38)
-        Me.ButtonViewReport.TabIndex = 28
+        Me.ButtonViewReport.TabIndex = 29
         Me.ButtonViewReport.Text = "&View report"
         Me.ButtonViewReport.UseVisualStyleBackColor = True
         '
@@ -399,6 +412,7 @@ Partial Class FormFindDups
     Friend WithEvents RadioButtonFoldSuffix As RadioButton
     Friend WithEvents RadioButtonFoldMerge As RadioButton
     Friend WithEvents RadioButtonFoldRemoveSuffix As RadioButton
+    Friend WithEvents LabelFoldRestore As Label
     Friend WithEvents CheckBoxIgnoreFolders As CheckBox
     Friend WithEvents TextBoxIgnoreFoldersWords As TextBox
     Friend WithEvents GroupBoxFiles As GroupBoxB

@@ -46,6 +46,17 @@ Friend Class FormFindDups
     ''' </summary>
     Private lastReportFile As String = ""
 
+    ''' <summary>
+    ''' Form1 creates this form in its own constructor and localizes it again only for a language
+    ''' other than English, so the texts are loaded here once.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        localizeTextsDesigner()
+        localizeTexts()
+        reloadTextsDesigner()
+    End Sub
+
     Friend Sub localizeTextsDesigner()
         ttdUcFindDuplicates = My.Resources.WorldTexts.wttdUcFindDuplicates
         ttdUcDuplicateFoldeFindOptions = My.Resources.WorldTexts.wttdUcDuplicateFoldeFindOptions
@@ -91,9 +102,10 @@ Friend Class FormFindDups
         CheckBoxFoldSimiName.Text = ttdUcSimilarN_ame
         RadioButtonFoldSuffix.Text = ttdUcPut_SuffDupInDupliFolders
         RadioButtonFoldMerge.Text = ttdUcMer_geDupliFoldeInteractively
+        RadioButtonFoldRemoveSuffix.Text = ttdUcRemoveAll_SuffDuplicate
         ' Removing the suffixes also merges the marker folders of moved files back into their
-        ' parents, so one option carries both captions.
-        RadioButtonFoldRemoveSuffix.Text = ttdUcRemoveAll_SuffDuplicate & vbNewLine & ttdUcRestoreDupliFilesToOrigiFolders
+        ' parents; this line under the option says so.
+        LabelFoldRestore.Text = ttdUcRestoreDupliFilesToOrigiFolders
         CheckBoxIgnoreFolders.Text = ttdUcIgnore
         GroupBoxFiles.Text = " " & ttdUcDuplicateFilesFindOptions & " "
         CheckBoxFiles.Text = ttdUcFi_les
@@ -130,6 +142,8 @@ Friend Class FormFindDups
     End Sub
 
     Private Sub FormFindDups_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' The tooltips read Form1, which is not ready while it creates this form.
+        reloadTextsFindDups()
         CheckBoxFolders_CheckedChanged(CheckBoxFolders, Nothing)
         CheckBoxFolders_CheckedChanged(CheckBoxFiles, Nothing)
     End Sub

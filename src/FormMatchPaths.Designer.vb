@@ -68,6 +68,7 @@ Partial Class FormMatchPaths
         Me.GroupBoxFolders.Controls.Add(Me.CheckBoxFoldOnlyStruct)
         Me.GroupBoxFolders.Controls.Add(Me.CheckBoxFoldDelDiffOut)
         Me.GroupBoxFolders.Controls.Add(Me.CheckBoxFoldCopyTime)
+        Me.GroupBoxFolders.ForeColor = System.Drawing.Color.Black
         Me.GroupBoxFolders.Location = New System.Drawing.Point(12, 8)
         Me.GroupBoxFolders.Name = "GroupBoxFolders"
         Me.GroupBoxFolders.Size = New System.Drawing.Size(600, 216)
@@ -162,6 +163,7 @@ Partial Class FormMatchPaths
         Me.GroupBoxFiles.Controls.Add(Me.CheckBoxDiffSizeTimeName)
         Me.GroupBoxFiles.Controls.Add(Me.CheckBoxTryMoveFromParent)
         Me.GroupBoxFiles.Controls.Add(Me.CheckBoxDelDiffOut)
+        Me.GroupBoxFiles.ForeColor = System.Drawing.Color.Black
         Me.GroupBoxFiles.Location = New System.Drawing.Point(12, 232)
         Me.GroupBoxFiles.Name = "GroupBoxFiles"
         Me.GroupBoxFiles.Size = New System.Drawing.Size(600, 340)
@@ -294,6 +296,7 @@ Partial Class FormMatchPaths
         Me.GroupBoxOptions.Controls.Add(Me.CheckBoxReport)
         Me.GroupBoxOptions.Controls.Add(Me.CheckBoxOverwrite)
         Me.GroupBoxOptions.Controls.Add(Me.CheckBoxPreview)
+        Me.GroupBoxOptions.ForeColor = System.Drawing.Color.Black
         Me.GroupBoxOptions.Location = New System.Drawing.Point(12, 580)
         Me.GroupBoxOptions.Name = "GroupBoxOptions"
         Me.GroupBoxOptions.Size = New System.Drawing.Size(600, 112)

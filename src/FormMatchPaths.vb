@@ -43,6 +43,16 @@ Friend Class FormMatchPaths
     ''' </summary>
     Private lastReportFile As String = ""
 
+    ''' <summary>
+    ''' Form1 creates this form in its own constructor and localizes it again only for a language
+    ''' other than English, so the texts are loaded here once.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        localizeTextsDesigner()
+        reloadTextsDesigner()
+    End Sub
+
     Friend Sub localizeTextsDesigner()
         ttdUcSynchronizePathsSourcFoldeToDestination = My.Resources.WorldTexts.wttdUcSynchronizePathsSourcFoldeToDestination
         ttdUcFoldersMatchOptions = My.Resources.WorldTexts.wttdUcFoldersMatchOptions
@@ -115,6 +125,8 @@ Friend Class FormMatchPaths
     End Sub
 
     Private Sub FormMatchPaths_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' The tooltip reads Form1, which is not ready while it creates this form.
+        reloadTextsMatchPaths()
         CheckBoxFolders_CheckedChanged(CheckBoxFolders, Nothing)
         CheckBoxFolders_CheckedChanged(CheckBoxFiles, Nothing)
     End Sub

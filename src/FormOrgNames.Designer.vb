@@ -18,6 +18,7 @@ Partial Class FormOrgNames
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Me.GroupBox1 = New GroupBoxB()
         Me.CheckBoxFiles = New System.Windows.Forms.CheckBox()
         Me.CheckBoxFolders = New System.Windows.Forms.CheckBox()
@@ -50,6 +51,7 @@ Partial Class FormOrgNames
         Me.CheckBoxOverwrite = New System.Windows.Forms.CheckBox()
         Me.ButtonApply = New System.Windows.Forms.Button()
         Me.ButtonViewReport = New System.Windows.Forms.Button()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.GroupBox1.SuspendLayout()
         Me.GroupBoxTags.SuspendLayout()
         Me.SuspendLayout()
@@ -321,6 +323,7 @@ Partial Class FormOrgNames
         Me.Controls.Add(Me.CheckBoxOverwrite)
         Me.Controls.Add(Me.ButtonApply)
         Me.Controls.Add(Me.ButtonViewReport)
+        Me.Font = New System.Drawing.Font("Segoe UI", 9.0!)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.KeyPreview = True
         Me.MaximizeBox = False
@@ -369,4 +372,5 @@ Partial Class FormOrgNames
     Friend WithEvents CheckBoxOverwrite As System.Windows.Forms.CheckBox
     Friend WithEvents ButtonApply As System.Windows.Forms.Button
     Friend WithEvents ButtonViewReport As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
 End Class

@@ -44,6 +44,22 @@ Friend Class FormOrgNames
     ''' </summary>
     Private lastReportFile As String = ""
 
+    ''' <summary>
+    ''' Form1 localizes this form again only for a language other than English, so the texts are
+    ''' loaded here once.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        localizeTextsDesigner()
+        localizeTexts()
+        reloadTextsDesigner()
+    End Sub
+
+    Private Sub FormOrgNames_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' The tooltips read Form1, which is not ready while it creates this form.
+        reloadTextsOrgNames()
+    End Sub
+
     Friend Sub localizeTextsDesigner()
         ttdUcOrganizeMedia = My.Resources.WorldTexts.wttdUcOrganizeMedia
         ttdUcOrganizeMediaOptions = My.Resources.WorldTexts.wttdUcOrganizeMediaOptions
@@ -116,9 +132,8 @@ Friend Class FormOrgNames
     ''' </summary>
     Friend Sub reloadTextsOrgNames()
         TextBoxCaseExcept.Text = ttLcAAndAvecComConDaDe & " " & ttLcVous
-        Dim tip As New ToolTip
-        tip.SetToolTip(ButtonViewReport, Form1.viewReportsTooltip)
-        tip.SetToolTip(TextBoxTagsNames, ttUcTheTagTTitleMustBe)
+        ToolTip1.SetToolTip(ButtonViewReport, Form1.viewReportsTooltip)
+        ToolTip1.SetToolTip(TextBoxTagsNames, ttUcTheTagTTitleMustBe)
     End Sub
 
     Private Function flag(chk As CheckBox, ParamArray texts() As String) As String()
