@@ -64,11 +64,13 @@ Public Class AppFixture
     ''' <summary>
     ''' Waits until the window is idle: no file job running and the UI queue handled.
     ''' </summary>
+    Private Shared ReadOnly searching As FieldInfo = GetType(EasyMediaSelection.Form1).GetField("searchingPaths", BindingFlags.Instance Or BindingFlags.NonPublic)
+
     Friend Sub Settle(Optional timeoutMs As Integer = 20000)
         Dim until = Date.Now.AddMilliseconds(timeoutMs)
         Do
             Thread.Sleep(100)
-            Dim busy As Boolean = CBool(Form.Invoke(Function() Form.processingFile))
+            Dim busy As Boolean = CBool(Form.Invoke(Function() Form.processingFile OrElse CBool(searching.GetValue(Form))))
             If Not busy Then Exit Do
         Loop While Date.Now < until
         Form.Invoke(Sub() Application.DoEvents())

@@ -20,4 +20,37 @@ Public Class BrowsingTests
         End Try
         Assert.Equal({"a.mp3", "b.mp3", "c.mp3"}, app.Items())
     End Sub
+
+    <Fact>
+    Public Sub TheFolderKeysStepThroughTheFoldersOfTheSourceTree()
+        Dim tree = Path.Combine(app.Root, "tree")
+        For Each n In {"a", "b"}
+            Directory.CreateDirectory(Path.Combine(tree, n))
+            MediaTagsTests.writeMp3(Path.Combine(tree, n, n & ".mp3"), n, "P", "L")
+        Next
+        Try
+            app.Drop("txtPath", "dropPathIn_DragDrop", tree)
+            app.Key(Keys.F6)
+            Assert.Equal(Path.Combine(tree, "a"), CStr(app.Field("folderInPath")))
+            Assert.Equal({"a.mp3"}, app.Items())
+            app.Key(Keys.F6)
+            Assert.Equal({"b.mp3"}, app.Items())
+            app.Key(Keys.F5)
+            Assert.Equal(Path.Combine(tree, "a"), CStr(app.Field("folderInPath")))
+        Finally
+            app.Drop("txtPath", "dropPathIn_DragDrop", app.Music)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ThePlayFlowKeysCycleThroughTheModesAndTheListCaptionFollows()
+        Dim mode0 = CInt(app.Field("playMode"))
+        Dim caption0 = app.Run(Function() app.Form.Frame3.Text)
+        app.Key(Keys.Shift Or Keys.Right)
+        Assert.Equal((mode0 + 1) Mod 5, CInt(app.Field("playMode")))
+        Assert.NotEqual(caption0, app.Run(Function() app.Form.Frame3.Text))
+        app.Key(Keys.Shift Or Keys.Left)
+        Assert.Equal(mode0, CInt(app.Field("playMode")))
+        Assert.Equal(caption0, app.Run(Function() app.Form.Frame3.Text))
+    End Sub
 End Class
