@@ -80,6 +80,7 @@ Public Class AppFixture
     ''' Calls a member of the window that only the window itself reaches, on the UI thread.
     ''' </summary>
     Friend Function Call0(name As String, ParamArray args() As Object) As Object
+        ' ByRef parameters come back in args.
         Dim m As MethodInfo = GetType(EasyMediaSelection.Form1).GetMethods(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public) _
             .First(Function(x) x.Name = name AndAlso x.GetParameters.Length = args.Length)
         Return Run(Function() m.Invoke(Form, args))

@@ -30,4 +30,19 @@ Public Class StartTests
             app.Run(Sub() about.Hide())
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TheCommandLineNamesAFolderOrAMediaFileToOpen()
+        Dim q As String = Chr(34)
+        Dim args As Object() = {q & app.Music & q, "", ""}
+        app.Call0("getFirstMediaFileOrFolderFromCmd", args)
+        Assert.Equal({app.Music, "folder"}, {args(1), args(2)})
+        Dim song = Path.Combine(app.Music, "b.mp3")
+        args = {song, "", ""}
+        app.Call0("getFirstMediaFileOrFolderFromCmd", args)
+        Assert.Equal({song, "m"}, {args(1), args(2)})
+        args = {q & Path.Combine(app.Root, "missing") & q, "", ""}
+        app.Call0("getFirstMediaFileOrFolderFromCmd", args)
+        Assert.Equal("", args(1))
+    End Sub
 End Class
