@@ -719,7 +719,7 @@ Partial Friend Class Form1
 		End If
 	End Sub
 
-	Private Sub txtNowPlaying_TextChanged() Handles txtNowPlaying.TextChanged
+	Private Sub txtNowPlaying_TextChanged()
 		' This parameterless overload lets code trigger the preview reload without event
 		' arguments.
 		txtNowPlaying_TextChanged(txtNowPlaying, New EventArgs())
