@@ -536,6 +536,7 @@ Partial Friend Class Form1
         ' The flag is cleared once the worker has started. The background move is tracked by
         ' pendingUndosCounter.
         processingUndo = False
+        updateButtonsState()
 
     End Sub
 

@@ -158,16 +158,17 @@ Partial Friend Class Form1
     End Sub
 
     Private Sub treeFilesListIn_Scroll(sender As Object, e As EventArgs) Handles treeFilesListIn.Scroll
-        If modeTreeMatchFiles Then
+        If modeTreeMatchFiles AndAlso treeFilesListIn.TopItem IsNot Nothing Then
             ' The same index is used on the other list, which only lines up while both lists come
-            ' from one matchListsGeneric run. The Count check covers lists of unequal length.
+            ' from one matchListsGeneric run. The Count check covers lists of unequal length; an
+            ' empty list has no TopItem.
             Dim index As Integer = treeFilesListIn.TopItem.Index
             If index < treeFilesListOut.Items.Count Then treeFilesListOut.TopItem = treeFilesListOut.Items(index)
         End If
     End Sub
 
     Private Sub treeFilesListOut_Scroll(sender As Object, e As EventArgs) Handles treeFilesListOut.Scroll
-        If modeTreeMatchFiles Then
+        If modeTreeMatchFiles AndAlso treeFilesListOut.TopItem IsNot Nothing Then
             Dim index As Integer = treeFilesListOut.TopItem.Index
             If index < treeFilesListIn.Items.Count Then treeFilesListIn.TopItem = treeFilesListIn.Items(index)
         End If

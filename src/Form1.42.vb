@@ -232,10 +232,13 @@ Partial Friend Class Form1
                 Dim tempName As String = source.TrimEnd(pDSc) & "~" & Guid.NewGuid.ToString("N")
                 Directory.Move(source, tempName)
                 Directory.Move(tempName, dest)
-            ElseIf LCase(Path.GetPathRoot(source)) = LCase(Path.GetPathRoot(dest)) Then
-                Directory.Move(source, dest)
             Else
-                FileIO.FileSystem.MoveDirectory(source, dest)
+                Try
+                    Directory.Move(source, dest)
+                Catch ex As IOException When Not Directory.Exists(dest)
+                    ' Across volumes Directory.Move fails, so the folder is copied and removed.
+                    FileIO.FileSystem.MoveDirectory(source, dest)
+                End Try
             End If
             Return True
         Catch
