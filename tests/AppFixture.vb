@@ -45,6 +45,34 @@ Public Class AppFixture
         If Not ready.Wait(60000) Then Throw New TimeoutException("the main window did not open")
         If failure IsNot Nothing Then Throw New InvalidOperationException("the main window failed to open", failure)
         Drop("txtPath", "dropPathIn_DragDrop", Music)
+        Dim answering As New Thread(AddressOf answerMessages)
+        answering.IsBackground = True
+        answering.Start()
+    End Sub
+
+    ''' <summary>
+    ''' The texts of the message boxes the window showed, each answered with its default button.
+    ''' </summary>
+    Friend ReadOnly Messages As New List(Of String)
+
+    Private Sub answerMessages()
+        Do
+            Thread.Sleep(200)
+            Try
+                Form.Invoke(Sub()
+                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
+                                    If f.GetType.Name <> "MessageBoxForm" Then Continue For
+                                    Dim text = f.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                    SyncLock Messages
+                                        Messages.Add(CStr(text?.GetValue(f)))
+                                    End SyncLock
+                                    f.Close()
+                                Next
+                            End Sub)
+            Catch
+                If Form Is Nothing OrElse Form.IsDisposed Then Exit Do
+            End Try
+        Loop
     End Sub
 
     ''' <summary>

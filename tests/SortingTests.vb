@@ -1,0 +1,83 @@
+Imports System.Windows.Forms
+
+<Collection("app")>
+Public Class SortingTests
+    Private ReadOnly app As AppFixture
+
+    Public Sub New(app As AppFixture)
+        Me.app = app
+    End Sub
+
+    Private Function newFolder(name As String, ParamArray songs() As String) As String
+        Dim dir = Path.Combine(app.Root, name)
+        Directory.CreateDirectory(dir)
+        For Each s In songs
+            MediaTagsTests.writeMp3(Path.Combine(dir, s & ".mp3"), s, "P", "L")
+        Next
+        app.Drop("txtPath", "dropPathIn_DragDrop", dir)
+        Return dir
+    End Function
+
+    Private Function selected() As String
+        Return app.Run(Function() app.Form.txtNowPlaying.Text)
+    End Function
+
+    <Fact>
+    Public Sub TheFirstButtonMovesTheFileIntoItsWordsFolderAndUndoTakesItBack()
+        Try
+            Dim dir = newFolder("sort-move", "a", "b", "c")
+            Dim good = Path.Combine(dir, CStr(app.Run(Function() app.Form.cmdBtn1.Text)).Replace("&", ""))
+            Directory.CreateDirectory(good)
+            File.WriteAllText(Path.Combine(good, "b.mp3"), "already there")
+            Assert.Equal("a.mp3", selected())
+            app.Run(Sub() app.Form.cmdBtn1.PerformClick())
+            Assert.True(File.Exists(Path.Combine(good, "a.mp3")))
+            Assert.Equal({"b.mp3", "c.mp3"}, app.Items())
+            Assert.Equal("b.mp3", selected())
+            ' A name that is taken gets a new one; nothing is overwritten.
+            app.Run(Sub() app.Form.cmdBtn1.PerformClick())
+            Assert.Equal("already there", File.ReadAllText(Path.Combine(good, "b.mp3")))
+            Assert.True(File.Exists(Path.Combine(good, "b (2).mp3")))
+            app.Run(Sub() app.Form.cmdUndo.PerformClick())
+            app.Settle()
+            app.Run(Sub() app.Form.cmdUndo.PerformClick())
+            app.Settle()
+            Assert.True(File.Exists(Path.Combine(dir, "a.mp3")))
+            Assert.True(File.Exists(Path.Combine(dir, "b.mp3")))
+            Assert.Equal({"b.mp3"}, Directory.GetFiles(good).Select(Function(f) Path.GetFileName(f)).ToArray)
+        Finally
+            app.Drop("txtPath", "dropPathIn_DragDrop", app.Music)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RenameKeepsTheExtensionAndRefusesANameThatExists()
+        Try
+            Dim dir = newFolder("sort-rename", "a", "b")
+            app.Run(Sub() app.Form.txtNowPlayingEdit.Text = "b")
+            app.Run(Sub() app.Form.cmdRename.PerformClick())
+            Assert.True(File.Exists(Path.Combine(dir, "a.mp3")))
+            Assert.NotEmpty(app.Messages)
+            app.Run(Sub() app.Form.txtNowPlayingEdit.Text = "first song")
+            app.Run(Sub() app.Form.cmdRename.PerformClick())
+            Assert.Equal({"b.mp3", "first song.mp3"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
+        Finally
+            app.Drop("txtPath", "dropPathIn_DragDrop", app.Music)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheDeleteKeySendsTheFileToTheTrash()
+        Try
+            Dim dir = newFolder("sort-delete", "gone" & Guid.NewGuid.ToString("N"), "zz")
+            Dim name = selected()
+            app.Key(Keys.Delete)
+            Assert.False(File.Exists(Path.Combine(dir, name)))
+            Dim trash = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Trash", "files", name)
+            Assert.True(File.Exists(trash))
+            File.Delete(trash)
+        Finally
+            app.Drop("txtPath", "dropPathIn_DragDrop", app.Music)
+        End Try
+    End Sub
+End Class
