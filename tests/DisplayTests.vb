@@ -64,4 +64,16 @@ Public Class DisplayTests
             app.Run(Sub() app.Form.Option1.Checked = True)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub MusicIsLoadedIntoThePlayerWithItsTagsAndThePlayButtonPausesIt()
+        selectFile("b.mp3")
+        Dim player = app.Run(Function() app.Form.WindowsMediaPlayer1)
+        Assert.Equal(Path.Combine(app.Music, "b.mp3"), app.Run(Function() player.URL))
+        Assert.Contains("Song b", app.Run(Function() CType(app.Field("ArtLabel"), Label).Text))
+        Dim before = app.Run(Function() player.playState)
+        Dim play = app.Field("ToolBarPlay")
+        app.Run(Sub() CType(play, Object).PerformClick())
+        Assert.NotEqual(before, app.Run(Function() player.playState))
+    End Sub
 End Class

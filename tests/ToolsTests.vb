@@ -133,4 +133,29 @@ Public Class ToolsTests
             app.Drop("txtPath", "dropPathIn_DragDrop", app.Music)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub FindDuplicatesRefusesADateBoundInAWrongForm()
+        Dim tool = CType(app.Field("frmFindDups"), FormFindDups)
+        Dim seen As Integer = app.Messages.Count
+        Dim report As String = lastReport(tool)
+        Try
+            app.Key(Keys.Control Or Keys.K)
+            app.Run(Sub()
+                        tool.CheckBoxFiles.Checked = True
+                        tool.CheckBoxDateBounds.Checked = True
+                        tool.TextBoxDateMin.Text = "2021-13"
+                        tool.TextBoxDateMax.Text = ""
+                        tool.ButtonProcess.PerformClick()
+                    End Sub)
+            Threading.Thread.Sleep(600)
+            Assert.Contains("2021-13", app.Messages.Skip(seen).Single)
+            Assert.Equal(report, lastReport(tool))
+        Finally
+            app.Run(Sub()
+                        tool.CheckBoxDateBounds.Checked = False
+                        tool.Close()
+                    End Sub)
+        End Try
+    End Sub
 End Class
