@@ -76,4 +76,36 @@ Public Class DisplayTests
         app.Run(Sub() CType(play, Object).PerformClick())
         Assert.NotEqual(before, app.Run(Function() player.playState))
     End Sub
+
+    <Fact>
+    Public Sub AnMpoShowsAsAStereoPairInFullScreenAndF9SwapsTheViews()
+        Dim dir = Path.Combine(app.Root, "stereo")
+        Directory.CreateDirectory(dir)
+        File.WriteAllBytes(Path.Combine(dir, "pair.mpo"), jpeg(Color.Red).Concat(jpeg(Color.Blue)).ToArray)
+        Dim box = CType(app.Field("pictureBoxStereo"), PictureBox)
+        Dim halves = Function() app.Run(Function()
+                                            Dim bmp = CType(box.Image, Bitmap)
+                                            Return {bmp.GetPixel(bmp.Width \ 4, bmp.Height \ 2), bmp.GetPixel(3 * bmp.Width \ 4, bmp.Height \ 2)}
+                                        End Function)
+        Try
+            app.Drop("txtPath", "dropPathIn_DragDrop", Path.Combine(dir, "pair.mpo"))
+            If Not CBool(app.Field("modeOnlyMedia3D")) Then app.Call0("toggleMode3D")
+            If Not CBool(app.Field("mode3DImage")) Then app.Call0("toggleMode3DImage")
+            Do While CInt(app.Field("fullScreenMode")) < 3
+                app.Key(Keys.F11)
+            Loop
+            Dim shown = halves()
+            Assert.True(shown(0).R > 200 AndAlso shown(1).B > 200)
+            app.Key(Keys.F9)
+            shown = halves()
+            Assert.True(shown(0).B > 200 AndAlso shown(1).R > 200)
+            app.Key(Keys.F9)
+        Finally
+            Do While CInt(app.Field("fullScreenMode")) > 0
+                app.Key(Keys.F11)
+            Loop
+            app.Drop("txtPath", "dropPathIn_DragDrop", app.Music)
+            app.Run(Sub() app.Form.Option1.Checked = True)
+        End Try
+    End Sub
 End Class
