@@ -53,4 +53,21 @@ Public Class BrowsingTests
         Assert.Equal(mode0, CInt(app.Field("playMode")))
         Assert.Equal(caption0, app.Run(Function() app.Form.Frame3.Text))
     End Sub
+
+    <Fact>
+    Public Sub APathTypedIntoTheSourceBoxIsTakenWithEnter()
+        Dim dir = Path.Combine(app.Root, "typed")
+        Directory.CreateDirectory(dir)
+        MediaTagsTests.writeMp3(Path.Combine(dir, "t.mp3"), "T", "P", "L")
+        Try
+            app.Run(Sub()
+                        app.Form.txtPath.Focus()
+                        app.Form.txtPath.Text = dir
+                    End Sub)
+            app.Key(Keys.Enter)
+            Assert.Equal({"t.mp3"}, app.Items())
+        Finally
+            app.Drop("txtPath", "dropPathIn_DragDrop", app.Music)
+        End Try
+    End Sub
 End Class
