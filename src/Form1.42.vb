@@ -283,11 +283,7 @@ Partial Friend Class Form1
     ''' ignoring case. Called from workers too.
     ''' </summary>
     Private Function check4Extension(ByVal f As FileInfo) As Boolean
-        Dim fileName As String = LCase(f.Name)
-        For Each pat As String In Split(File1.Pattern, ";")
-            If pat <> "" AndAlso fileName Like LCase(pat) Then Return True
-        Next
-        Return False
+        Return matchesTypes(f.Name, File1.Pattern)
     End Function
 
     Private Sub showFileProps()

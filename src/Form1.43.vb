@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Text.RegularExpressions
 
 Partial Friend Class Form1
@@ -29,12 +28,7 @@ Partial Friend Class Form1
     ''' File1.Pattern, ignoring case. "*.s.m??" style patterns work as with Like.
     ''' </summary>
     Private Function IsSearchPatternMatch(path As String) As Boolean
-        Dim fileName As String = LCase(IO.Path.GetFileName(path))
-        For Each pat As String In File1.Pattern.Split(";"c)
-            pat = Trim(pat)
-            If pat <> "" AndAlso fileName Like LCase(pat) Then Return True
-        Next
-        Return False
+        Return matchesTypes(path, File1.Pattern)
     End Function
 
 End Class

@@ -320,9 +320,14 @@ Partial Friend Class Form1
         Return newPath
     End Function
 
+    ''' <summary>
+    ''' True when the file name of the path matches one of the ";"-separated wildcards of types,
+    ''' ignoring case. Called from workers too.
+    ''' </summary>
     Private Shared Function matchesTypes(fileName As String, types As String) As Boolean
+        Dim name As String = LCase(Path.GetFileName(fileName))
         For Each pat In types.Split(";"c)
-            If LCase(Path.GetFileName(fileName)) Like LCase(pat) Then Return True
+            If name Like LCase(pat) Then Return True
         Next
         Return False
     End Function

@@ -1,5 +1,3 @@
-Imports System.Globalization
-
 ''' <summary>
 ''' "Find duplicates" tool window. Form1 creates it once, shows and hides it (toggleFindDups) and
 ''' cancels its closing, so it is only ever hidden. The options go to Form1.processFindDups as
@@ -198,7 +196,7 @@ Friend Class FormFindDups
             Dim dateBound As Date
             For Each dateBox As TextBox In {TextBoxDateMin, TextBoxDateMax}
                 Dim dateText As String = Trim(dateBox.Text)
-                If dateText <> "" AndAlso Not Date.TryParseExact(dateText, Form1.inputDateFormats, CultureInfo.InvariantCulture, DateTimeStyles.None, dateBound) Then
+                If dateText <> "" AndAlso Not Date.TryParseExact(dateText, Form1.inputDateFormats, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dateBound) Then
                     MsgBox(ttUcFilesDates & " :  " & ttUcInvalidText & "  '" & dateText & "'" & vbNewLine & vbNewLine &
                            String.Join("  |  ", Form1.inputDateFormats), MsgBoxStyle.Exclamation, Form1.mainFormCaption & "- " & ttdUcFindDuplicates & " ")
                     dateBox.Focus()

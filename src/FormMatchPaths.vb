@@ -151,9 +151,6 @@ Friend Class FormMatchPaths
     End Function
 
     Private Sub ButtonProcess_Click(sender As Object, e As EventArgs) Handles ButtonProcess.Click
-        ' Nothing starts while a file action runs.
-        If Form1.processingFile Then Exit Sub
-
         ' A new set each run: the worker adds its file counts to the two-slot arrays, [0] source
         ' and [1] destination, so they must start empty.
         Dim pars As New parsMatchPaths
@@ -187,8 +184,8 @@ Friend Class FormMatchPaths
         pars.OverwriteRep = flagOf(CheckBoxOverwrite)
         pars.PreviewOnly = flagOf(CheckBoxPreview)
 
-        ' processMatchPaths refuses, and names no report, without a destination folder other than
-        ' the source.
+        ' processMatchPaths refuses, and names no report, while a file action runs or without a
+        ' destination folder other than the source.
         Form1.processMatchPaths(pars)
 
         If pars.DoReport = "1" AndAlso pars.reportFile <> "" Then lastReportFile = pars.reportFile

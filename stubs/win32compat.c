@@ -31,10 +31,6 @@ BOOL LockWindowUpdate(void *hWndLock) { (void)hWndLock; return 1; }
 /* Messages (WM_VSCROLL from the folder tree drag) are accepted and answered with 0. */
 intptr_t SendMessage(void *hWnd, int msg, intptr_t wParam, intptr_t *lParam)
 { (void)hWnd; (void)msg; (void)wParam; (void)lParam; return 0; }
-intptr_t SendMessageA(void *hWnd, int msg, intptr_t wParam, intptr_t *lParam)
-{ return SendMessage(hWnd, msg, wParam, lParam); }
-intptr_t SendMessageW(void *hWnd, int msg, intptr_t wParam, intptr_t *lParam)
-{ return SendMessage(hWnd, msg, wParam, lParam); }
 
 /* The cursor position is kept here: GetCursorPos reports what SetCursorPos set. */
 typedef struct { int x, y; } POINT;
@@ -261,8 +257,6 @@ int SHFileOperation(SHFILEOPSTRUCT *op)
     }
     return rc == 0 ? 0 : (errno ? errno : 1);
 }
-int SHFileOperationA(SHFILEOPSTRUCT *op) { return SHFileOperation(op); }
-int SHFileOperationW(SHFILEOPSTRUCT *op) { return SHFileOperation(op); }
 
 /* ---------------- shell32: properties sheet ---------------- */
 
@@ -292,8 +286,6 @@ BOOL ShellExecuteEx(SHELLEXECUTEINFO *info)
     fflush(stdout);
     return 1;
 }
-BOOL ShellExecuteExA(SHELLEXECUTEINFO *info) { return ShellExecuteEx(info); }
-BOOL ShellExecuteExW(SHELLEXECUTEINFO *info) { return ShellExecuteEx(info); }
 
 /* ---------------- shell32 / ole32: folder dialog ---------------- */
 
@@ -311,8 +303,6 @@ void *SHBrowseForFolderW(void *lpbi)
     snprintf(chosenFolder, sizeof chosenFolder, "%s", home && *home ? home : "/");
     return (void *)1;
 }
-void *SHBrowseForFolder(void *lpbi) { return SHBrowseForFolderW(lpbi); }
-void *SHBrowseForFolderA(void *lpbi) { return SHBrowseForFolderW(lpbi); }
 
 /* Writes the path into the caller's buffer (MAX_PATH long, as the program passes it). */
 int SHGetPathFromIDList(int pidl, char *pszPath)
@@ -321,8 +311,6 @@ int SHGetPathFromIDList(int pidl, char *pszPath)
     snprintf(pszPath, 260, "%s", chosenFolder);
     return 1;
 }
-int SHGetPathFromIDListA(int pidl, char *pszPath) { return SHGetPathFromIDList(pidl, pszPath); }
-int SHGetPathFromIDListW(int pidl, char *pszPath) { return SHGetPathFromIDList(pidl, pszPath); }
 
 /* The ID list is a token, nothing to free. */
 void CoTaskMemFree(int hMem) { (void)hMem; }

@@ -93,12 +93,16 @@ Public Class AppFixture
     ''' Waits until the window is idle: no file job running and the UI queue handled.
     ''' </summary>
     Private Shared ReadOnly searching As FieldInfo = GetType(EasyMediaSelection.Form1).GetField("searchingPaths", BindingFlags.Instance Or BindingFlags.NonPublic)
+    Private Shared ReadOnly scanner As PropertyInfo = GetType(EasyMediaSelection.Form1).GetProperty("searchWorker", BindingFlags.Instance Or BindingFlags.NonPublic)
 
     Friend Sub Settle(Optional timeoutMs As Integer = 20000)
         Dim until = Date.Now.AddMilliseconds(timeoutMs)
         Do
             Thread.Sleep(100)
-            Dim busy As Boolean = CBool(Form.Invoke(Function() Form.processingFile OrElse CBool(searching.GetValue(Form))))
+            Dim busy As Boolean = CBool(Form.Invoke(Function()
+                                                        Dim scan = CType(scanner.GetValue(Form), System.ComponentModel.BackgroundWorker)
+                                                        Return Form.processingFile OrElse CBool(searching.GetValue(Form)) OrElse (scan IsNot Nothing AndAlso scan.IsBusy)
+                                                    End Function))
             If Not busy Then Exit Do
         Loop While Date.Now < until
         Form.Invoke(Sub() Application.DoEvents())
@@ -127,6 +131,10 @@ Public Class AppFixture
     ''' Drops a path on a control of the window, as a user drops a file or folder from outside.
     ''' </summary>
     Friend Sub Drop(controlName As String, handler As String, path As String)
+        ' Folders the test just made make the folder watcher rescan the tree; that rescan ends
+        ' first, so it can't put back the folder it started from.
+        Thread.Sleep(300)
+        Settle()
         Dim data As New DataObject(DataFormats.FileDrop, New String() {path})
         Dim ctrl As Object = Field(controlName)
         Call0(handler, ctrl, New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy Or DragDropEffects.Move, DragDropEffects.Copy))

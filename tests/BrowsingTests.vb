@@ -55,16 +55,18 @@ Public Class BrowsingTests
     End Sub
 
     <Fact>
-    Public Sub APathTypedIntoTheSourceBoxIsTakenWithEnter()
+    Public Sub APathTypedIntoTheSourceBoxIsTakenWhenTheBoxIsLeft()
         Dim dir = Path.Combine(app.Root, "typed")
         Directory.CreateDirectory(dir)
         MediaTagsTests.writeMp3(Path.Combine(dir, "t.mp3"), "T", "P", "L")
+        ' The new folder makes the folder watcher rescan the tree; that rescan ends first.
+        Threading.Thread.Sleep(500)
+        app.Settle()
         Try
-            app.Run(Sub()
-                        app.Form.txtPath.Focus()
-                        app.Form.txtPath.Text = dir
-                    End Sub)
-            app.Key(Keys.Enter)
+            ' Enter in the box only moves the focus on; leaving the box takes the path. Focus is not
+            ' dependable without a window manager, so the box is left by its handler.
+            app.Run(Sub() app.Form.txtPath.Text = dir)
+            app.Call0("txtPath_Leave", app.Form.txtPath, EventArgs.Empty)
             Assert.Equal({"t.mp3"}, app.Items())
         Finally
             app.Drop("txtPath", "dropPathIn_DragDrop", app.Music)
