@@ -382,7 +382,7 @@ Partial Friend Class Form1
             restoreFormPositions()
             restoreAnchors()
 
-            changeFormVisibility(Me)
+            changeFormVisibility(Me, True)
             MinimumSize = lastForm1MinSize
             adjustShowArtMode(False)
             chkTreeAllFiles.Visible = True

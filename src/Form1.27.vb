@@ -352,7 +352,7 @@ Partial Class Form1
       End If
     End If
   End Sub
-  Private Sub changeFormVisibility(ByVal curform As Form, Optional ByVal visibleState As Boolean = True)
+  Private Sub changeFormVisibility(ByVal curform As Form, ByVal visibleState As Boolean)
     Dim curControl As Control
     For Each curControl In curform.Controls
       changeFormVisibility(curControl, visibleState)

@@ -12,7 +12,7 @@ Partial Friend Class Form1
         ' tooltip and labels are refreshed.
         Invoke(New delegSub0par(AddressOf relatedFolders))
         Invoke(New delegSub0par(AddressOf updateTooltipFolderIn))
-        Invoke(New delegSub0par(AddressOf updateFullscreenMediaLabels))
+        Invoke(New delegSub0par(Sub() updateFullscreenMediaLabels(lastMediaFilePath, lastMediaFileName, lastMediaFileDetails)))
     End Sub
 
 

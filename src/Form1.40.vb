@@ -393,7 +393,7 @@ Partial Friend Class Form1
         setRadioEnabled(Option4, Not autoModeState AndAlso PDFmodeIsActive)
         setRadioEnabled(Option5, Not autoModeState)
         adjustPattern()
-        startSelecOrFirstFile(True)
+        startSelecOrFirstFile(False)
         updateListFrame()
         refreshMediaLabels(True)
     End Sub

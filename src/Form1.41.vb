@@ -56,8 +56,6 @@ Partial Friend Class Form1
             scr_lr_W = scr_W
             scr_lr_H = scr_H
         End If
-        scr_ratio = scr_lr_W / scr_lr_H
-        scr_ratioInv = scr_lr_H / scr_lr_W
 
         ' Stepping by 3 can pass the limits, so the parallax is clamped here.
         If curXParallax > maxXParallax Then curXParallax = maxXParallax
@@ -317,7 +315,7 @@ Partial Friend Class Form1
         Dim lastFileShown As String = txtNowPlaying.Text
         modeOnlyMedia3D = Not modeOnlyMedia3D
         adjustPattern()
-        startSelecOrFirstFile(True)
+        startSelecOrFirstFile(False)
 
         ' A file that stays selected is not loaded again, so its image is drawn for the new mode.
         If operMode = "i" AndAlso txtNowPlaying.Text <> "" AndAlso txtNowPlaying.Text = lastFileShown Then
@@ -377,13 +375,7 @@ Partial Friend Class Form1
         modeTopBotDisplay = Not modeTopBotDisplay
         setWarnLabelDims()
         If useTimeCursor Then displayTimeCursor(True)
-        Select Case operMode
-            Case "i"
-                If fullScreenMode = 3 Then displayFullScreenImage(False)
-            Case "v"
-                If fullScreenMode = 2 Then displayFullScreenVideo()
-        End Select
-        refreshMediaLabels(True)
+        refreshDisplay()
     End Sub
 
     ''' <summary>
