@@ -643,6 +643,14 @@ Partial Friend Class Form1
 		End With
 	End Sub
 
+	Private Sub txtBoxes_KeyDown(eventSender As Object, eventArgs As KeyEventArgs) Handles txtPath.KeyDown, txtFolderOut.KeyDown, txtNowPlayingEdit.KeyDown
+		' Enter and Escape are Form1_KeyDown's; Shift+Enter shows the properties of the file or
+		' folder the box names, as in the text view and in the folder tree.
+		If eventArgs.KeyData <> (Keys.Shift Or Keys.Enter) Then Exit Sub
+		eventArgs.SuppressKeyPress = True
+		If eventSender Is txtNowPlayingEdit Then showFileProps() Else PropertiesDialogCls.showPropertiesDialog(CType(eventSender, TextBox).Text)
+	End Sub
+
 	Private Sub txtNowPlayingEdit_TextChanged(eventSender As Object, eventArgs As EventArgs) Handles txtNowPlayingEdit.TextChanged
 		Dim k As Integer
 		Dim fileNameA As String()

@@ -276,10 +276,12 @@ Partial Friend Class Form1
 						bmpSrc = New Bitmap(w2, h)
 						bmpDest = New Bitmap(w2, h)
 					End If
-					' Matching the source resolution keeps the copy one pixel to one pixel,
-					' because GDI+ otherwise scales DrawImage by the DPI ratio.
-					bmpSrc.SetResolution(rawImage.HorizontalResolution, rawImage.VerticalResolution)
-					bmpDest.SetResolution(rawImage.HorizontalResolution, rawImage.VerticalResolution)
+					' Matching the source resolution, where the file gives one, keeps the copy one
+					' pixel to one pixel, because GDI+ otherwise scales DrawImage by the DPI ratio.
+					If rawImage.HorizontalResolution > 0 AndAlso rawImage.VerticalResolution > 0 Then
+						bmpSrc.SetResolution(rawImage.HorizontalResolution, rawImage.VerticalResolution)
+						bmpDest.SetResolution(rawImage.HorizontalResolution, rawImage.VerticalResolution)
+					End If
 					Dim GWS As Graphics = Graphics.FromImage(bmpDest)
 					GWS.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic 'is an enumerator which declares the imode the bicubic image iterpolation
 					GWS.PixelOffsetMode = Drawing2D.PixelOffsetMode.HighQuality         ' causes the drawing of all pixels extremely smooth and even in their contrast

@@ -435,6 +435,7 @@ Partial Friend Class Form1
         If selIndex = -1 Then
             selIndex = Me.TextBox1.Find(textToFind, 0, -1, optionNext)
         End If
+        If selIndex > -1 Then Me.TextBox1.Select(selIndex, textToFind.Length)
         Return selIndex
     End Function
 
@@ -453,6 +454,7 @@ Partial Friend Class Form1
         If selIndex = -1 Then
             selIndex = Me.TextBox1.Find(textToFind, 0, -1, optionPrev)
         End If
+        If selIndex > -1 Then Me.TextBox1.Select(selIndex, textToFind.Length)
         Return selIndex
     End Function
 
@@ -508,6 +510,7 @@ Partial Friend Class Form1
             Do
                 oldSelStart = newSelStart
                 newSelStart = Me.TextBox1.Find(textToFind, newSelStart, optionNext) + textToFind.Length
+                If newSelStart >= textToFind.Length Then Me.TextBox1.Select(newSelStart - textToFind.Length, textToFind.Length)
                 selOK = (Me.TextBox1.SelectionLength > 0)
                 If selOK AndAlso newSelStart > oldSelStart Then
                     Me.TextBox1.SelectionBackColor = selColor

@@ -480,10 +480,11 @@ Partial Friend Class Form1
         Else
             undoOK = True
             ' When no background move follows, the folder of filename2 is removed if it is now
-            ' empty. Errors on delete are ignored.
+            ' empty, but never when it is the input or output root. Errors on delete are ignored.
             If Not doDoWork Then
                 Dim fileFolderCheck As String = Path.GetDirectoryName(sActionDone.filename2)
-                If filesOnFolderCount(fileFolderCheck) < 1 Then
+                Dim folderOK As Boolean = (fileFolderCheck.ToLower() = folderInPath.ToLower() OrElse fileFolderCheck.ToLower() = folderOutPath.ToLower())
+                If Not folderOK AndAlso filesOnFolderCount(fileFolderCheck) < 1 Then
                     Try
                         Directory.Delete(fileFolderCheck)
                     Catch

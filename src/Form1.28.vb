@@ -699,6 +699,31 @@ Partial Friend Class Form1
         End If
     End Sub
 
+    Private Sub File1_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles File1.KeyDown
+        Select Case e.KeyCode
+            Case Keys.Enter
+                ' Enter opens the selected file as a double-click does (with Shift, its properties).
+                e.SuppressKeyPress = True
+                openFileUserEvent()
+            Case Keys.A To Keys.Z, Keys.D0 To Keys.D9, Keys.NumPad0 To Keys.NumPad9
+                ' Mono's list selects by name when the key goes down, not from the typed
+                ' character that File1_KeyPress refuses.
+                e.Handled = True
+        End Select
+    End Sub
+
+    Private Sub File1_KeyPress(ByVal sender As Object, e As KeyPressEventArgs) Handles File1.KeyPress
+        ' Letters and digits are the program's shortcuts, so typing never selects a file by name.
+        e.Handled = True
+    End Sub
+
+    Private Sub File1_MouseWheel(ByVal sender As Object, e As MouseEventArgs) Handles File1.MouseWheel
+        ' As on the other wheels, one notch is one step: the file before or after the selected one.
+        Dim newIndex As Integer = File1.SelectedIndex - Math.Sign(e.Delta)
+        If newIndex >= 0 AndAlso newIndex < File1.Items.Count Then File1.SelectedIndex = newIndex
+        If TypeOf e Is HandledMouseEventArgs Then CType(e, HandledMouseEventArgs).Handled = True
+    End Sub
+
     Private Sub openFileUserEvent()
         If txtNowPlaying.Text = "" Then Exit Sub
         ' Shift alone shows the file properties. Any combination with Alt, or Shift with Ctrl,

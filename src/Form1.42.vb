@@ -150,6 +150,8 @@ Partial Friend Class Form1
                 Next
             End If
             e.Result = parsProc
+        Catch ex As ThreadAbortException
+            ' The program is ending: there is nothing to report.
         Catch ex As Exception
             MsgBox(ttUcCannotPerfoTheRequeOperation & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Critical, mainFormCaption & "- " & actionNames(parsProc.actionType) & " ")
         End Try

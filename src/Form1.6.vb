@@ -297,6 +297,7 @@ Partial Friend Class Form1
             appCultureName = IdiomsCulturesNames(appIdiom)
             resizeFormsWithText()
             resizeControlsWithText()
+            My.Forms.AboutBox.reloadTextsAboutBox()
         End If
 
         createContextMenus()

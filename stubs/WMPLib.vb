@@ -374,6 +374,16 @@ Namespace Global.AxWMPLib
             RaiseEvent MouseUpEvent(Me, New _WMPOCXEvents_MouseUpEvent(button, shift, e.X, e.Y))
         End Sub
 
+        ' As a player control does, it takes the keys and characters typed on it, so that none of
+        ' them acts as a caption's mnemonic; the form still sees them first.
+        Protected Overrides Function IsInputKey(keyData As Keys) As Boolean
+            Return True
+        End Function
+
+        Protected Overrides Function IsInputChar(charCode As Char) As Boolean
+            Return True
+        End Function
+
         Protected Overrides Sub Dispose(disposing As Boolean)
             If disposing Then stateTimer.Dispose()
             MyBase.Dispose(disposing)

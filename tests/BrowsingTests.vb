@@ -22,6 +22,21 @@ Public Class BrowsingTests
     End Sub
 
     <Fact>
+    Public Sub ATypedLetterLeavesTheListAsItIsAndEachWheelNotchStepsOneFile()
+        Dim list = app.Form.File1
+        app.Run(Sub() list.SelectedIndex = 0)
+        ' A key as the list's window gets it: the form's key preview, then the list itself.
+        Dim wndProc = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        app.Run(Sub() wndProc.Invoke(list, {Message.Create(list.Handle, &H100, New IntPtr(Keys.C), IntPtr.Zero)}))
+        Assert.Equal(0, app.Run(Function() list.SelectedIndex))
+        Dim onWheel = GetType(Control).GetMethod("OnMouseWheel", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        app.Run(Sub() onWheel.Invoke(list, {New HandledMouseEventArgs(MouseButtons.None, 0, 0, 0, -120)}))
+        Assert.Equal("b.mp3", app.Run(Function() app.Form.txtNowPlaying.Text))
+        app.Run(Sub() onWheel.Invoke(list, {New HandledMouseEventArgs(MouseButtons.None, 0, 0, 0, 360)}))
+        Assert.Equal(0, app.Run(Function() list.SelectedIndex))
+    End Sub
+
+    <Fact>
     Public Sub TheFolderKeysStepThroughTheFoldersOfTheSourceTree()
         Dim tree = Path.Combine(app.Root, "tree")
         For Each n In {"a", "b"}

@@ -66,6 +66,56 @@ Public Class DisplayTests
     End Sub
 
     <Fact>
+    Public Sub FindSelectsEachMatchCountsThemAllAndReplaceChangesTheFoundOne()
+        Dim dir = Path.Combine(app.Root, "find")
+        Directory.CreateDirectory(dir)
+        File.WriteAllText(Path.Combine(dir, "f.txt"), "hello world, hello world")
+        Dim box = CType(app.Field("TextBox1"), RichTextBox)
+        Try
+            app.Drop("txtPath", "dropPathIn_DragDrop", Path.Combine(dir, "f.txt"))
+            app.Call0("toggleFindReplace", 2)
+            app.Run(Sub() CType(app.Field("findText"), TextBox).Text = "world")
+            app.Run(Sub() CType(app.Field("textFindNextButton"), Button).PerformClick())
+            Assert.Equal({6, 5}, app.Run(Function() {box.SelectionStart, box.SelectionLength}))
+            app.Run(Sub() CType(app.Field("textFindNextButton"), Button).PerformClick())
+            Assert.Equal(19, app.Run(Function() box.SelectionStart))
+            app.Run(Sub() CType(app.Field("findAll"), CheckBox).Checked = True)
+            Assert.Equal("2", app.Run(Function() CType(app.Field("findAllLabel"), Label).Text))
+            app.Run(Sub() CType(app.Field("findAll"), CheckBox).Checked = False)
+            app.Run(Sub() CType(app.Field("replaceText"), TextBox).Text = "earth")
+            app.Run(Sub() CType(app.Field("textReplaceNextButton"), Button).PerformClick())
+            Assert.Equal("hello world, hello earth", app.Run(Function() box.Text))
+        Finally
+            app.Run(Sub() box.Modified = False)
+            app.Drop("txtPath", "dropPathIn_DragDrop", app.Music)
+            app.Run(Sub() app.Form.Option1.Checked = True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ASideBySideJpsWithoutAResolutionShowsItsHalf()
+        Dim dir = Path.Combine(app.Root, "jps")
+        Directory.CreateDirectory(dir)
+        Dim bytes As Byte()
+        Using bmp As New Bitmap(80, 30), ms As New MemoryStream
+            bmp.Save(ms, ImageFormat.Jpeg)
+            bytes = ms.ToArray
+        End Using
+        ' The JFIF header gives no unit and a density of 1 (an aspect ratio only).
+        bytes(13) = 0 : bytes(14) = 0 : bytes(15) = 1 : bytes(16) = 0 : bytes(17) = 1
+        File.WriteAllBytes(Path.Combine(dir, "pair.jps"), bytes)
+        Try
+            app.Drop("txtPath", "dropPathIn_DragDrop", Path.Combine(dir, "pair.jps"))
+            If Not CBool(app.Field("modeOnlyMedia3D")) Then app.Call0("toggleMode3D")
+            Assert.Equal(40, app.Run(Function() app.Form.Image1.Image.Width))
+        Finally
+            If CBool(app.Field("modeOnlyMedia3D")) Then app.Call0("toggleMode3D")
+            app.Drop("txtPath", "dropPathIn_DragDrop", app.Music)
+            app.Run(Sub() app.Form.Option1.Checked = True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub MusicIsLoadedIntoThePlayerWithItsTagsAndThePlayButtonPausesIt()
         selectFile("b.mp3")
         Dim player = app.Run(Function() app.Form.WindowsMediaPlayer1)

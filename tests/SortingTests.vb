@@ -51,6 +51,32 @@ Public Class SortingTests
     End Sub
 
     <Fact>
+    Public Sub UndoingACopyIntoTheDestinationRootKeepsThatFolder()
+        Dim dest = Path.Combine(app.Root, "sort-dest")
+        Directory.CreateDirectory(dest)
+        Dim mode0 = app.Field("processMode")
+        Try
+            app.Run(Sub() app.Form.chkUseDestFolder.CheckState = CheckState.Checked)
+            app.Drop("txtFolderOut", "dropPathOut_DragDrop", dest)
+            app.Run(Sub() app.Form.File1.SelectedIndex = 0)
+            app.Key(Keys.Control Or Keys.F1)
+            Assert.Equal(1, CInt(app.Field("processMode")))
+            app.Key(Keys.Control Or Keys.Insert)
+            app.Settle()
+            Assert.True(File.Exists(Path.Combine(dest, "a.mp3")))
+            app.Run(Sub() app.Form.cmdUndo.PerformClick())
+            app.Settle()
+            Assert.False(File.Exists(Path.Combine(dest, "a.mp3")))
+            Assert.True(Directory.Exists(dest))
+        Finally
+            While Not Equals(app.Field("processMode"), mode0)
+                app.Key(Keys.Control Or Keys.F1)
+            End While
+            app.Run(Sub() app.Form.chkUseDestFolder.CheckState = CheckState.Unchecked)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RenameKeepsTheExtensionAndRefusesANameThatExists()
         Try
             Dim dir = newFolder("sort-rename", "a", "b")
