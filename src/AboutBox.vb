@@ -71,8 +71,10 @@ Friend Class AboutBox
     End Sub
     Private Sub AboutBox_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' "Ok"-X-Button to hide and not Cancel on formClosing
-        e.Cancel = True
-        Me.Hide()
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
 
     End Sub
     Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
