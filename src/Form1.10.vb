@@ -554,11 +554,12 @@ Partial Friend Class Form1
                             ' albumArtImgTypes share its extension.
                             If LCase(Path.GetExtension(FileName)) = LCase(Path.GetExtension(imgFile)) Then
                                 Dim newStream As New System.IO.MemoryStream
-                                Dim newFileStream As New System.IO.FileStream(FileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-                                newFileStream.CopyTo(newStream)
-                                albumArtFolderPics.Add(newStream)
-                                newFileStream.Close()
-                                newFileStream.Dispose()
+                                Using newFileStream As New System.IO.FileStream(FileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+                                    newFileStream.CopyTo(newStream)
+                                    albumArtFolderPics.Add(newStream)
+                                    newFileStream.Close()
+                                    newFileStream.Dispose()
+                                End Using
                                 ArtFromImageFolder = True
 
                                 Exit For
