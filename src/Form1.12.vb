@@ -287,6 +287,8 @@ Partial Friend Class Form1
 					GWS.PixelOffsetMode = Drawing2D.PixelOffsetMode.HighQuality         ' causes the drawing of all pixels extremely smooth and even in their contrast
 					GWS.CompositingQuality = Drawing2D.CompositingQuality.AssumeLinear
 					GWS.DrawImage(rawImage, 0, 0, destR, GraphicsUnit.Pixel)
+					GWS.Dispose()
+					bmpSrc.Dispose()
 					displayImage = bmpDest
 				Else
 					displayImage = rawImage
