@@ -179,6 +179,8 @@ Partial Friend Class Form1
             cmdsMenu = cmdsImage
         ElseIf cmdsPathIn.Visible Then
             cmdsMenu = cmdsPathIn
+        Else
+            cmdsMenu = rootMenuOf(cmdsTextBox)
         End If
 
         Dim txtValue As Double
@@ -257,7 +259,7 @@ Partial Friend Class Form1
                 ' becomes 1.2 and 0.3 becomes 0.5.
                 txtValue = Int(10 * txtValue) / 10
                 If txtValue < 0.5 Then txtValue = 0.5
-                If slideShowTime <> txtValue Then
+                If slideShowTime <> CSng(txtValue) Then
                     slideShowTime = CSng(txtValue)
                     changedSShow = True
                     DirectCast(cmdsMenu.Items("sshow"), ToolStripMenuItem).Text = $"{ttUcSlideShow} :  {FormatP(slideShowTime, "0.0")} s"
@@ -280,6 +282,14 @@ Partial Friend Class Form1
         End If
 
     End Sub
+
+    Private Function rootMenuOf(item As ToolStripItem) As ContextMenuStrip
+        Dim it As ToolStripItem = item
+        While it.OwnerItem IsNot Nothing
+            it = it.OwnerItem
+        End While
+        Return TryCast(it.Owner, ContextMenuStrip)
+    End Function
 
     Private Sub cmdsAll_BoxTypeKeyDown(sender As Object, e As KeyEventArgs)
 
@@ -551,7 +561,7 @@ Partial Friend Class Form1
 
         ' The counter is raised before the list frame updates, so the frame reflects the pending
         ' undo.
-        pendingUndosCounter += 1
+        Interlocked.Increment(pendingUndosCounter)
         Invoke(New delegSub0par(AddressOf updateListFrame))
 
         ' The selection is set before the move and falls back to the earlier file if the move
@@ -593,7 +603,7 @@ Partial Friend Class Form1
 
         End Select
 
-        pendingUndosCounter -= 1
+        Interlocked.Decrement(pendingUndosCounter)
         ' The counter is kept from going below zero.
         If pendingUndosCounter < 0 Then pendingUndosCounter = 0
 
