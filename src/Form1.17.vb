@@ -338,7 +338,9 @@ Partial Friend Class Form1
                                     Else
                                         txtNowPlaying_TextChanged()
                                     End If
-                                Catch
+                                Catch ex As Exception
+                                    MsgBox(ttUcCannotPerfoTheRequeOperation & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Critical, mainFormCaption)
+                                    txtNowPlaying_TextChanged()
                                 End Try
                             End If
                         End If
@@ -842,14 +844,14 @@ Partial Friend Class Form1
                             If isAvailableKey Then
                                 playRate -= 0.1
                                 If playRate < 0.1 Then playRate = 0.1
+                                If WindowsMediaPlayer1.settings.isAvailable("Rate") Then
+                                    WindowsMediaPlayer1.settings.rate = playRate
+                                Else
+                                    playRate = 1
+                                End If
+                                refreshMediaLabels(True)
+                                e.SuppressKeyPress = True
                             End If
-                            If WindowsMediaPlayer1.settings.isAvailable("Rate") Then
-                                WindowsMediaPlayer1.settings.rate = playRate
-                            Else
-                                playRate = 1
-                            End If
-                            refreshMediaLabels(True)
-                            e.SuppressKeyPress = True
                         Case "i"
                             If isAvailableKey AndAlso slideShow Then
                                 slideShowTime -= 0.5
