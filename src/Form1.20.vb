@@ -312,6 +312,10 @@ Partial Friend Class Form1
             End If
         Catch ex As Exception
             readOk = False
+            Dim msg, cap As String
+            msg = ttUcCannotPerfoTheRequeOperation + vbNewLine + vbNewLine + ex.Message
+            cap = mainFormCaption
+            MsgBox(msg, MsgBoxStyle.Critical, cap)
         End Try
 
         ' Output is written only after a full parse with at least one cue. The return value is the
