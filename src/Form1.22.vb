@@ -522,16 +522,16 @@ Partial Friend Class Form1
     ''' and "photo_12" also match, because "1" lies in "12".
     ''' </summary>
     Private Shared Function areSimilarTextsDups(text0 As String, text1 As String) As Boolean
-        ' Only the raw inputs are tested for empty; text emptied by removeCopyFields is not.
+        ' The raw inputs are tested for empty here; names left with no tokens are refused below.
         If text0 = "" OrElse text1 = "" Then Return False
         text0 = text0.ToLower : text1 = text1.ToLower
         text0 = removeCopyFields(text0) : text1 = removeCopyFields(text1)
         Dim delims = New String() {"_", "-", ".", " ", "(", ")", "[", "]"}
         Dim sp0 = text0.Split(delims, StringSplitOptions.RemoveEmptyEntries)
         Dim sp1 = text1.Split(delims, StringSplitOptions.RemoveEmptyEntries)
-        ' Two names that reduce to no tokens, for example both made only of copy words, pass with
-        ' 0 = 0 and are reported similar.
-        If sp0.Count <> sp1.Count Then Return False
+        ' Two names that reduce to no tokens, for example both made only of copy words, are not
+        ' reported similar.
+        If sp0.Count <> sp1.Count OrElse sp0.Count = 0 Then Return False
         Dim inStrCount = 0
         For index = 0 To sp0.Count - 1
             If InStr(sp0(index), sp1(index)) > 0 OrElse InStr(sp1(index), sp0(index)) > 0 Then inStrCount += 1
