@@ -284,10 +284,12 @@ Partial Friend Class Form1
             Dim movedone As Boolean = False
             For trinCnt = 1 To 20
                 Try
-                    ' With ThrowException, a user cancel in the shell dialog raises an exception
-                    ' and counts as a failed attempt.
+                    ' With ThrowException, a user cancel in the shell dialog raises an exception,
+                    ' ends the attempts and counts as a failure.
                     Microsoft.VisualBasic.FileIO.FileSystem.MoveDirectory(sortlist.Item(In0).path0, sortlist.Item(In0).path1, Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
                     movedone = True
+                Catch excancel As OperationCanceledException
+                    Exit For
                 Catch
                     Thread.Sleep(tryMoveDelay)
                     Continue For
