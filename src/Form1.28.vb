@@ -26,7 +26,7 @@ Partial Friend Class Form1
     Private Sub relatedFolders(ByVal initPath As String, ByVal selPath As String)
         ' CancelAsync must reach the running worker before getAllSubFoldersAsync replaces the
         ' searchWorker field with a new one.
-        If searchingPaths Then searchWorker.CancelAsync()
+        If searchingPaths OrElse (searchWorker IsNot Nothing AndAlso searchWorker.IsBusy) Then searchWorker.CancelAsync()
         relatedFoldersAsync(initPath, selPath)
     End Sub
 
@@ -202,11 +202,12 @@ Partial Friend Class Form1
         Dim curTop As String
         Dim selPath As String = foldersList(foldersList.Count - 1)
         foldersListLeafs.Add(selPath)
-        ' Walking the sorted list backwards, an entry is a leaf when it is not contained in the
-        ' last leaf kept. For "C:\a", "C:\a\b", "C:\c": "C:\c" and "C:\a\b" are leaves, but "C:\a"
-        ' is inside "C:\a\b", so it is not.
+        ' Walking the sorted list backwards, an entry is a leaf when no leaf already kept lies
+        ' beneath it. For "C:\a", "C:\a\b", "C:\c": "C:\c" and "C:\a\b" are leaves, but "C:\a\b"
+        ' is inside "C:\a", so "C:\a" is not.
         For i As Integer = foldersList.Count - 2 To 0 Step -1
-            If InStr(selPath, foldersList(i)) = 0 Then
+            Dim parentPrefix As String = foldersList(i).TrimEnd(pDSc) & pDSc
+            If Not foldersListLeafs.Exists(Function(leaf) leaf.StartsWith(parentPrefix, StringComparison.Ordinal)) Then
                 selPath = foldersList(i)
                 foldersListLeafs.Add(selPath)
             End If
@@ -216,8 +217,8 @@ Partial Friend Class Form1
         If lastSelPath = "" Then
             activeFolder = 0
         Else
-            ' IndexOf is case-sensitive. On a miss, the deepest listed folder whose text is
-            ' contained in lastSelPath and still exists is taken; otherwise it falls back to index
+            ' IndexOf is case-sensitive. On a miss, the deepest listed folder that is lastSelPath
+            ' or one of its parents and still exists is taken; otherwise it falls back to index
             ' 0.
             ifnd = foldersList.IndexOf(lastSelPath)
             If ifnd < 0 Then
@@ -226,7 +227,7 @@ Partial Friend Class Form1
                 curTop = foldersList(0)
                 For i As Integer = foldersList.Count - 1 To 0 Step -1
                     itm = foldersList(i)
-                    If InStr(lastSelPath, itm) > 0 Then
+                    If (lastSelPath.TrimEnd(pDSc) & pDSc).StartsWith(itm.TrimEnd(pDSc) & pDSc, StringComparison.Ordinal) Then
                         If IO.Directory.Exists(itm) Then
                             ifnd = i
                             curTop = itm
@@ -500,7 +501,7 @@ Partial Friend Class Form1
             For i As Integer = 0 To foldersListLeafs.Count - 1
                 ' the leaf is searched from each leaf then selects from the
                 ' first leaf that starts with the current path in folder
-                If InStr(foldersListLeafs(i), folderInPath) > 0 Then
+                If (foldersListLeafs(i).TrimEnd(pDSc) & pDSc).StartsWith(folderInPath.TrimEnd(pDSc) & pDSc, StringComparison.Ordinal) Then
                     pos = i
                     Exit For
                 End If
