@@ -99,8 +99,8 @@ Partial Class Form1
                         ' The high word of LParam carries the device and key bits. Example: a high
                         ' word of &H8001 sets the &H8000 bit, so ignore is True, and gives dwKeys
                         ' = 1, which calls changeFolder(-1).
-                        Dim cmd As Integer = (msg.LParam.ToInt32() And &HFFFF)
-                        Dim uDevice As Integer = ((msg.LParam.ToInt32() >> 16) And &HFFFF)
+                        Dim cmd As Integer = CInt(msg.LParam.ToInt64() And &HFFFF)
+                        Dim uDevice As Integer = CInt((msg.LParam.ToInt64() >> 16) And &HFFFF)
                         Dim dwKeys As Integer = uDevice And &HFFF
                         Dim ignore As Boolean = (uDevice And &H8000) = &H8000
 
@@ -174,8 +174,8 @@ Partial Class Form1
                 Select Case msg.Msg And &HFFF0
                     Case WM_AppComm_User
 
-                        Dim sngWPRM As Int32 = msg.LParam.ToInt32() And &HFFFF
-                        Dim sngLPRM As Int32 = ((msg.LParam.ToInt32() >> 16) And &HFFFF)
+                        Dim sngWPRM As Int32 = CInt(msg.LParam.ToInt64() And &HFFFF)
+                        Dim sngLPRM As Int32 = CInt((msg.LParam.ToInt64() >> 16) And &HFFFF)
                         Dim intVirtKey As Int32
                         ' Both bits &H100 and &H200 must be set. One of them alone does not count.
                         Dim flagEnable As Boolean = (sngLPRM And &H300) = &H300
