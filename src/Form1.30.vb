@@ -661,7 +661,7 @@ Partial Class Form1
     ''' <summary>
     ''' Selects the next list item whose display text matches the box's text. It uses the same "*"
     ''' and prefix rules as the folder search and wraps past the last item. The search starts after
-    ''' the first selected item, or after index 0 when nothing is selected.
+    ''' the first selected item, or at index 0 when nothing is selected.
     ''' </summary>
     Private Sub treeFindNextFiles(ByRef list As ListViewScroll, txtBox As TextBox)
         Dim text As String = txtBox.Text.ToLower()
@@ -675,7 +675,7 @@ Partial Class Form1
         End If
         Dim foundBefore As Boolean = False
         Dim foundAfter As Boolean = False
-        Dim startIdx As Integer = 0
+        Dim startIdx As Integer = -1
         If list.SelectedIndices.Count > 0 Then startIdx = list.SelectedIndices(0)
         Dim foundIdx As Integer = startIdx
         For i As Integer = startIdx + 1 To list.Items.Count - 1
