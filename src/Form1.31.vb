@@ -26,10 +26,10 @@ Partial Friend Class Form1
         Dim found As Boolean = False
         Dim found2 As Boolean = False
 
-        Dim iFound As Integer = 0
+        Dim iFound As Integer = list.Items.Count
 
         ' The search starts just above the first selected item; with nothing selected it starts at
-        ' 0.
+        ' the last item.
         If list.SelectedIndices.Count > 0 Then iFound = list.SelectedIndices.Item(0)
 
         Dim iSelect As Integer = iFound
@@ -186,7 +186,7 @@ Partial Friend Class Form1
         ' Drive roots are never deleted.
         If System.IO.Path.GetPathRoot(sNode).ToLower = sNode.ToLower Then Exit Sub
         ' The open media folder is the deleted one or lies inside it, so playback is closed first.
-        If InStr(folderInPath.ToLower, sNode.ToLower) > 0 Then closeMedia()
+        If folderInPath.ToLower = sNode.ToLower OrElse folderInPath.ToLower.StartsWith(sNode.ToLower.TrimEnd(pDSc) & pDSc) Then closeMedia()
         Try
             ' Cancelling a dialog throws and is swallowed, so the path boxes move to the parent
             ' only after a completed delete.
@@ -275,10 +275,10 @@ Partial Friend Class Form1
                 ' The open folder is the renamed one or lies inside it, so media is closed and the
                 ' path updated before the move; inClose lets both catch blocks put the old path
                 ' back.
-                If InStr(folderInPath.ToLower, oldFullname.ToLower) > 0 Then
+                If folderInPath.ToLower = oldFullname.ToLower OrElse folderInPath.ToLower.StartsWith(oldFullname.ToLower.TrimEnd(pDSc) & pDSc) Then
                     closeMedia()
-                    folderInPath = newFullname
-                    If activeFolder = 0 Then folderInBasePath = newFullname
+                    folderInPath = newFullname & folderInPath.Substring(oldFullname.Length)
+                    If activeFolder = 0 Then folderInBasePath = folderInPath
                     inClose = True
                 End If
 
@@ -556,8 +556,14 @@ Partial Friend Class Form1
             If parsF.actionType = 0 Then 'move folder
 
                 ' This runs on a worker thread, so closeMedia is marshalled to the UI thread.
-                If InStr(folderInPath.ToLower, parsF.fromFullName.ToLower) > 0 Then Invoke(New delegSub0par(AddressOf closeMedia))
+                Dim inMoved As Boolean = folderInPath.ToLower = parsF.fromFullName.ToLower OrElse folderInPath.ToLower.StartsWith(parsF.fromFullName.ToLower.TrimEnd(pDSc) & pDSc)
+                If inMoved Then Invoke(New delegSub0par(AddressOf closeMedia))
                 Microsoft.VisualBasic.FileIO.FileSystem.MoveDirectory(parsF.fromFullName, destFullName, Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+                If inMoved Then
+                    folderInPath = destFullName & folderInPath.Substring(parsF.fromFullName.Length)
+                    If activeFolder = 0 Then folderInBasePath = folderInPath
+                    checkFilesChangesFSW.Path = folderInPath
+                End If
 
             Else 'copiar pasta
 
@@ -657,8 +663,8 @@ Partial Friend Class Form1
 
                 Select Case parsF.actionType
 
-                    ' Up to 20 tries with tryMoveDelay between them; after the last failure ok
-                    ' stays False, so the file is skipped with no message and no undo entry.
+                    ' Up to 20 tries with tryMoveDelay between them; after the last failure its
+                    ' error is raised and reported by the catch below, with no undo entry.
                     Case 0, 3 'Move
 
                         ' The file selected in the player is closed first, through Invoke because
@@ -666,15 +672,18 @@ Partial Friend Class Form1
                         If Strings.LCase(fileInFullName) = Strings.LCase(folderInPath.TrimEnd(pDSc) & pDSc & selectedFile) Then Invoke(New delegSub0par(AddressOf closeMedia))
 
                         Dim act As Action(Of String, String) = AddressOf MoveRenFileAllFS
+                        Dim lastMoveEx As Exception = Nothing
                         For i As Integer = 1 To 20
                             Try
                                 act(fileInFullName, fileOutFullName)
                                 ok = True
                                 Exit For
-                            Catch
+                            Catch exMv As Exception
+                                lastMoveEx = exMv
                                 Threading.Thread.Sleep(tryMoveDelay)
                             End Try
                         Next
+                        If Not ok AndAlso lastMoveEx IsNot Nothing Then Throw lastMoveEx
 
                     Case 1 'Copy
 
