@@ -639,26 +639,27 @@ Partial Friend Class Form1
                         Dim ris As Boolean = False
                         ' If the file being renamed is the one open as media, it is closed first
                         ' so its handle does not block the move.
-                        If LCase(oldFullName) = LCase(folderInPath.TrimEnd(pDSc) & pDSc & selectedFile) Then
+                        Dim isMediaFile As Boolean = (LCase(oldFullName) = LCase(folderInPath.TrimEnd(pDSc) & pDSc & selectedFile))
+                        If isMediaFile Then
                             Me.Invoke(New delegSub0par(AddressOf closeMedia))
                         End If
                         Dim ActionRenMF As New System.Action(Of String, String)(AddressOf MoveRenFileAllFS)
                         ' Up to 20 tries, 200 ms apart, because the file can still be held open
                         ' for a moment, for example just after closeMedia. Each failed try sleeps,
-                        ' so a rename that never succeeds blocks the UI thread for about 20 × 200
-                        ' = 4000 ms. After that ris stays False and nothing is pushed on the undo
-                        ' stack.
+                        ' so a rename that never succeeds blocks the UI thread for about 19 × 200
+                        ' = 3800 ms. The last try's error is passed to the outer handler, which
+                        ' shows it and restores the old name.
                         For nTry As Integer = 1 To 20
                             Try
                                 ActionRenMF(oldFullName, newFullName)
                                 ris = True
                                 Exit For
-                            Catch
+                            Catch When nTry < 20
                                 Thread.Sleep(tryMoveDelay)
                             End Try
                         Next
                         If ris Then
-                            selectedFile = newName & IO.Path.GetExtension(oldFullName)
+                            If isMediaFile Then selectedFile = IO.Path.GetFileName(newFullName)
                             curListView.SelectedItems(0).Tag = newFullName
                             Dim aActionDone As sActionDone
                             ' Type 2 marks a rename. filename1 holds the old name and filename2
