@@ -641,10 +641,10 @@ Partial Friend Class Form1
                                                               Dim fileExt As String = LCase(Path.GetExtension(fileName))
                                                               If modeOnlyMedia3D Then
                                                                   Dim is3DImage As Boolean = False
-                                                                  ' The extension is matched as a substring of the
-                                                                  ' type list string. A file with no extension never
+                                                                  ' The extension is matched as a whole "*.ext;" entry
+                                                                  ' of the type list. A file with no extension never
                                                                   ' matches.
-                                                                  is3DImage = fileExt <> "" AndAlso InStr(image3DFilesTypes, fileExt) > 0
+                                                                  is3DImage = fileExt <> "" AndAlso InStr(image3DFilesTypes & ";", "*" & fileExt & ";") > 0
                                                                   Dim is3DVideo As Boolean = False
                                                                   ' Wildcards are stripped so each ";"-separated
                                                                   ' pattern becomes a plain fragment, e.g. "*x*"
@@ -692,7 +692,7 @@ Partial Friend Class Form1
                                                                               fileTypes = browserFilesTypes
                                                                       End Select
                                                                   End If
-                                                                  result = fileExt <> "" AndAlso InStr(fileTypes, fileExt) > 0
+                                                                  result = fileExt <> "" AndAlso InStr(fileTypes & ";", "*" & fileExt & ";") > 0
                                                               End If
                                                               Return result
                                                           End Function

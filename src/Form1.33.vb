@@ -119,7 +119,7 @@ Partial Class Form1
         ' This is a substring search of the lowercased extension in the type list, so list entries
         ' must be lowercase. For example, "Song.MP3" gives ".mp3", which is found in
         ' musicFilesTypes.
-        validMedia = (InStr(fileType, LCase(Path.GetExtension(fileName))) > 0)
+        validMedia = (InStr(fileType & ";", "*" & LCase(Path.GetExtension(fileName)) & ";") > 0)
     End Function
 
     Private Sub changeFolderTreeColor()
