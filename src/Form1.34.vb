@@ -115,7 +115,7 @@ Partial Class Form1
                 Dim fList = My.Computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, ucFilesFilter.Split(";"c)).ToList
                 fList.Sort()
                 fis(f) = fList
-                filesNums(f) = fList.Count
+                filesNums(f) = If(showHidFile, fList.Count, fList.Where(Function(p) Not File.GetAttributes(p).HasFlag(FileAttributes.Hidden)).Count())
             Catch
                 'path lenght too much!!!!
             End Try
@@ -382,8 +382,8 @@ Partial Class Form1
             '
             Dim folderNode As XElement
             Dim hasFiles As Boolean
-            ' filesNums counts every file matching the filter, hidden ones included. It is not the
-            ' count of shown files.
+            ' filesNums counts the files matching the filter that are shown. Hidden ones are left
+            ' out when hidden files are not shown.
             If onlyFoldsWithFiles AndAlso filesNums(f) = 0 Then
                 folderNode = New XElement("b", New Object() {IO.Path.GetFileName(tmpPath), New XAttribute("style", If(darkMode, "color:Grey;", "color:DimGrey;"))})
                 hasFiles = False
