@@ -9,11 +9,15 @@ Class GroupBoxB
 	Private bordColor As Color
 	'variables
 	Private halfTextHeight As Integer
+	Private oldParent As Control
 
 	Public Sub New()
 		label.Top = 0
 		label.AutoSize = True
 		Me.Controls.Add(label)
+		halfTextHeight = Me.Font.Height \ 2
+		label.Left = halfTextHeight
+		bordColor = If(Me.ForeColor = Color.Black, Color.FromArgb(220, 220, 220), Color.FromArgb(80, 80, 80))
 	End Sub
 
 	''' <summary>
@@ -21,13 +25,17 @@ Class GroupBoxB
 	''' starts half a text height down so it runs through the label's middle.
 	''' </summary>
 	Protected Overrides Sub OnPaint(e As PaintEventArgs)
-		Dim r As Rectangle = e.ClipRectangle
+		Dim r As Rectangle = Me.ClientRectangle
 		r.Y += halfTextHeight
 		r.Height -= halfTextHeight
 		ControlPaint.DrawBorder(e.Graphics, r, bordColor, ButtonBorderStyle.Solid)
 	End Sub
 
 	Protected Overrides Sub OnParentChanged(e As EventArgs)
+		If oldParent IsNot Nothing Then
+			RemoveHandler oldParent.ClientSizeChanged, AddressOf OnParentClientResize
+		End If
+		oldParent = Me.Parent
 		If Me.Parent IsNot Nothing Then
 			AddHandler Me.Parent.ClientSizeChanged, AddressOf OnParentClientResize
 		End If
