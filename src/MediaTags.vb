@@ -119,6 +119,7 @@ Module MediaTags
 
         ' Any exception is swallowed, and the tag keeps whatever the parser had set before it
         ' failed.
+        Dim inFile As FileStream = Nothing
         Try
             tag.fileName = file
             Dim fInfo As New FileInfo(file)
@@ -129,7 +130,7 @@ Module MediaTags
 
             ' FileShare.ReadWrite lets the file be read while another process has it open for
             ' writing.
-            Dim inFile As FileStream = IO.File.Open(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+            inFile = IO.File.Open(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
 
             Dim buffer(7) As Byte
             inFile.Read(buffer, 0, 8)
@@ -193,6 +194,8 @@ Module MediaTags
             inFile.Close()
             inFile.Dispose()
         Catch
+        Finally
+            If inFile IsNot Nothing Then inFile.Dispose()
         End Try
 
         ' This runs outside the Try, so a string field left as Nothing would throw to the caller.
@@ -329,7 +332,7 @@ Module MediaTags
                 ' Moves the window forward by one byte.
                 buffer(0) = buffer(1)
                 buffer(1) = buffer(2)
-                inFile.Read(buffer, 2, 1)
+                If inFile.Read(buffer, 2, 1) = 0 Then Exit Do
             Loop
         Catch
         End Try
