@@ -47,7 +47,7 @@ Module MediaTagsFlac
                 Dim blockLen As Byte() = {firstInfo(1), firstInfo(2), firstInfo(3)}
                 Dim PosNext As Integer = (blockLen(0) * 256 + blockLen(1)) * 256 + blockLen(2)
 
-                Select Case tagType
+                Select Case tagType And &H7F
                     Case 0
                         readStreamInfo(inFileBr, PosNext)
                     Case 4
@@ -121,8 +121,8 @@ Module MediaTagsFlac
 
     End Sub
     ''' <summary>
-    ''' Vorbis lengths are little-endian, unlike the big-endian FLAC headers. Field names must be
-    ''' upper case to match.
+    ''' Vorbis lengths are little-endian, unlike the big-endian FLAC headers. Field names match in
+    ''' any case.
     ''' </summary>
     Private Sub readVorbisComment(inFileBr As BinaryReader, ByRef tag As MediaTag)
         Dim vendortString As UInt32 = inFileBr.ReadUInt32()
@@ -134,9 +134,9 @@ Module MediaTagsFlac
         For i As UInt32 = 1 To userCommentList
             len = inFileBr.ReadUInt32()
             Dim inStr As String = readStringUTF8(inFileBr, len)
-            ' A value is cut at its first "=".
-            Dim vals() As String = inStr.Split("=")
-            Select Case vals(0)
+            ' The field name ends at the first "=".
+            Dim vals() As String = inStr.Split(New Char() {"="c}, 2)
+            Select Case vals(0).ToUpperInvariant()
                 Case "TITLE"
                     tag.strTitle = vals(1)
                 Case "ARTIST"
