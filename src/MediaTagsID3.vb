@@ -374,7 +374,7 @@ Module MediaTagsID3
         ' stream or after about 100 KB.
         Do While (Not (bytMp3Header(0) = &HFF _
             AndAlso (bytMp3Header(1) And &HE0) = &HE0 _
-            AndAlso (bytMp3Header(1) And &H18) <> 1 _
+            AndAlso (bytMp3Header(1) And &H18) <> &H8 _
             AndAlso (bytMp3Header(1) And &H6) <> 0 _
             AndAlso (bytMp3Header(2) And &HF0) <> &HF0 _
             AndAlso (bytMp3Header(2) And &HF0) <> 0 _
@@ -449,7 +449,7 @@ Module MediaTagsID3
                 sizeBKdata = {bytVBRHeader(13), bytVBRHeader(12), bytVBRHeader(11), bytVBRHeader(10)}
                 frameCnt = {bytVBRHeader(17), bytVBRHeader(16), bytVBRHeader(15), bytVBRHeader(14)}
                 Dim offsetQualities As Int16 = BitConverter.ToInt16({bytVBRHeader(19), bytVBRHeader(18)}, 0)
-                Dim tableSize As Int16 = BitConverter.ToInt16({bytVBRHeader(21), bytVBRHeader(22)}, 0)
+                Dim tableSize As Int16 = BitConverter.ToInt16({bytVBRHeader(23), bytVBRHeader(22)}, 0)
                 ' The VBRI length is its fixed 26 bytes plus the seek table, entries times entry
                 ' size.
                 lenVBRHeader += (26 + (offsetQualities * tableSize))
@@ -479,9 +479,10 @@ Module MediaTagsID3
             Case 3      'Mpeg 1
                 mp3SamplingFreq = Val(MediaTags.samplingFreqsMpeg1(samplingFreqIndex))
         End Select
-        ' Layer III frame size = 144 * bitrate / sample rate. With the rate in kHz this gives kbps
-        ' directly: 417.96 bytes * 44.1 / 144 = 128. The assignment to Integer rounds the result.
-        Dim avgBitRate As Integer = averFrameSize * mp3SamplingFreq / 144
+        ' Layer III frame size = 144 * bitrate / sample rate (72 for MPEG 2 and 2.5). With the rate
+        ' in kHz this gives kbps directly: 417.96 bytes * 44.1 / 144 = 128. The assignment to
+        ' Integer rounds the result.
+        Dim avgBitRate As Integer = averFrameSize * mp3SamplingFreq / If(mpegVersion = 3, 144, 72)
         tag.strBitRate = avgBitRate.ToString & " kbps" & If(isVBR, " VBR", "")
     End Sub
 
@@ -561,10 +562,11 @@ Module MediaTagsID3
                     Select Case bytes(0)
                         Case 1          'Needs BOM.. 0 = ASCII
                             If bytes.Length > 1 Then
-                                ' UTF-16 text is decoded as little-endian from after the encoding
-                                ' byte, and its first character (normally the BOM) is dropped. A
-                                ' remaining BOM of either order is then removed too.
-                                header.Data2 = encoding1.GetString(bytes, 1, bytes.Length - 1).Substring(1)
+                                ' UTF-16 text is decoded from after the encoding byte, as big-endian
+                                ' when it starts with FE FF and little-endian otherwise, and its first
+                                ' character (normally the BOM) is dropped. A remaining BOM of either
+                                ' order is then removed too.
+                                header.Data2 = If(bytes.Length > 2 AndAlso bytes(1) = &HFE AndAlso bytes(2) = &HFF, System.Text.Encoding.BigEndianUnicode, encoding1).GetString(bytes, 1, bytes.Length - 1).Substring(1)
                                 If header.Data2.Substring(0, 1) = ChrW(&HFEFF) OrElse header.Data2.Substring(0, 1) = ChrW(&HFFFE) Then
                                     header.Data2 = header.Data2.Substring(1)
                                 End If
@@ -573,9 +575,9 @@ Module MediaTagsID3
                             End If
 
                         Case Else
-                            ' Encoding bytes other than 1 are decoded with the system default code
-                            ' page.
-                            header.Data2 = encoding0.GetString(bytes, 1, bytes.Length - 1)
+                            ' Encoding byte 2 is UTF-16BE and 3 is UTF-8. Other encoding bytes are
+                            ' decoded with the system default code page.
+                            header.Data2 = If(bytes(0) = 3, System.Text.Encoding.UTF8, If(bytes(0) = 2, System.Text.Encoding.BigEndianUnicode, encoding0)).GetString(bytes, 1, bytes.Length - 1)
                     End Select
                     If header.Data2 <> "" Then
                         header.Data2 = cleanName(header.Data2)
