@@ -193,7 +193,7 @@ Module MediaTagsMP4
             End Select
         Loop While inFileBr.BaseStream.Position < endOfEsds AndAlso counter < 2
 
-        Return True
+        Return counter > 0
     End Function
 
     Private Function readIlst(ByVal inFileBr As IO.BinaryReader,
@@ -217,6 +217,7 @@ Module MediaTagsMP4
         tag.lstPics = New List(Of MediaTags.TagPicture)
         Do
             readBox(inFileBr, boxName, boxLen)
+            Dim itemDataStart As Long = inFileBr.BaseStream.Position
             Select Case boxName
                 Case "©nam" : tag.strTitle = readData(inFileBr)
                 Case "©ART" : tag.strPerformer = readData(inFileBr)
@@ -226,11 +227,12 @@ Module MediaTagsMP4
                 Case "trkn" : tag.strTrack = readData(inFileBr)
                 Case "©gen" : tag.strGenre = readData(inFileBr)
                 Case "covr" : Dim tagPic As New MediaTags.TagPicture
-                    readData(inFileBr, tagPic) : tag.lstPics.Add(tagPic)
+                    readData(inFileBr, tagPic) : If tagPic.bytPicData IsNot Nothing Then tag.lstPics.Add(tagPic)
                 ' Unknown items are skipped by their length, which keeps the loop on box
                 ' boundaries.
                 Case Else : inFileBr.BaseStream.Position += boxLen
             End Select
+            inFileBr.BaseStream.Position = itemDataStart + boxLen
 
         Loop While inFileBr.BaseStream.Position < boxStart
         Return True
@@ -270,6 +272,15 @@ Module MediaTagsMP4
         'Get 4 bytes as ASCII string as box Name 
         dataLength = boxSize - 8 'not read -- 4 byte for length, 4 bytes for box type
         boxName = readString(inFileBr, 4)
+        If boxSize = 1 Then
+            ' A size of 1 means a 64-bit big-endian size follows the box type.
+            Dim largeSizeBytes() As Byte = inFileBr.ReadBytes(8)
+            Array.Reverse(largeSizeBytes)
+            dataLength = BitConverter.ToInt64(largeSizeBytes, 0) - 16
+        ElseIf boxSize = 0 Then
+            ' A size of 0 means the box extends to the end of the file.
+            dataLength = inFileBr.BaseStream.Length - inFileBr.BaseStream.Position
+        End If
     End Sub
     Private Function readData(ByVal inFileBr As IO.BinaryReader, Optional ByRef tagPic As MediaTags.TagPicture = Nothing) As String
         'Reading each container or box in the hierarchy
