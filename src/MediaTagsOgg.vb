@@ -34,17 +34,21 @@ Module MediaTagsOgg
                 If Not readResult Then Exit Sub
 
                 If addNext Then
-                    ' New Byte(n) has n + 1 elements, so the joined packet has one extra zero byte
-                    ' at the end.
-                    baSegmentsCurrent = New Byte(baSegmentsPrev.Length + baSegments(0).Length) {}
+                    ' New Byte(n) has n + 1 elements, so the upper bound is the joined length
+                    ' minus one.
+                    baSegmentsCurrent = New Byte(baSegmentsPrev.Length + baSegments(0).Length - 1) {}
                     baSegmentsPrev.CopyTo(baSegmentsCurrent, 0)
                     baSegments(0).CopyTo(baSegmentsCurrent, baSegmentsPrev.Length)
-                    If addNextInSeg Then
+                    If addNextInSeg AndAlso baSegments.Count = 1 Then
                         baSegmentsPrev = baSegmentsCurrent
                     Else
                         baHeaderFirstPage.Add(baSegmentsCurrent)
                         For i = 1 To baSegments.Count - 1
-                            baHeaderFirstPage.Add(baSegments(i))
+                            If addNextInSeg AndAlso i = baSegments.Count - 1 Then
+                                baSegmentsPrev = baSegments(i)
+                            Else
+                                baHeaderFirstPage.Add(baSegments(i))
+                            End If
                         Next
                     End If
                 Else
@@ -134,7 +138,7 @@ Module MediaTagsOgg
 
         ' Bytes collected from trailing 255 values form an unfinished packet. addNext tells the
         ' caller to join it with the next page.
-        If bytSegmentCount = 255 AndAlso bytSegmentLength(254) = 255 Then
+        If bytSegmentCount > 0 AndAlso bytSegmentLength(bytSegmentCount - 1) = 255 Then
             buffer = inFileBr.ReadBytes(segLength)
             baSegments.Add(buffer)
             addNext = True
@@ -185,7 +189,7 @@ Module MediaTagsOgg
             Dim userComment As String = MediaTagsFlac.readStringUTF8(inFileBr, userCommentLength)
             ' Splits at the first '=' only, so "TITLE=a=b" gives "a=b".
             Dim userCommentSplit = userComment.Split(New Char() {"="c}, 2)
-            Select Case userCommentSplit(0)
+            Select Case userCommentSplit(0).ToUpperInvariant()
                 Case "TITLE"
                     tag.strTitle = userCommentSplit(1)
                 Case "ARTIST"
