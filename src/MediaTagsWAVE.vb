@@ -111,7 +111,7 @@ Module MediaTagsWAVE
                 End Select
 
                 'Check for the one pad byte required to keep 16-bit alignment
-                inFile.Position += inFile.Position Mod 2 - parity
+                inFile.Position += (inFile.Position - parity) Mod 2
             Loop Until inFile.Position >= totLength
 
             'Calculate Bit rate
@@ -183,7 +183,10 @@ Module MediaTagsWAVE
         blockLen -= 4
         Dim sBlockTitle As String = Encoding.Default.GetString(bytData)
 
-        If sBlockTitle <> "INFO" Then Exit Sub 'only handle INFO for now
+        If sBlockTitle <> "INFO" Then 'only handle INFO for now
+            inFileBr.BaseStream.Position += blockLen 'skip rest of the list
+            Exit Sub
+        End If
 
         'read size of string and string, repeat until end of list
         Dim sFieldType, sFieldContent As String
