@@ -261,7 +261,7 @@ Module MediaTagsWM
         Dim frame As WMExtFrame
         Dim iFrames As UInt16 = inFileBr.ReadUInt16
         Dim iFiles As Integer = 0
-        Do
+        Do While iFiles < iFrames
             frame = GetExtFrame(inFileBr)
             iFiles += 1
             'Get items used to populate MP3 v2 Tags
@@ -283,7 +283,7 @@ Module MediaTagsWM
                     tag.lstPics.Add(frame.Data1)
             End Select
 
-        Loop While iFiles < iFrames
+        Loop
 
 
     End Sub
