@@ -22,8 +22,8 @@ Class clsBrowseForFolderNet
 
 	Delegate Function BrowseCallbackProc(hwnd As IntPtr, uMsg As Integer, lParam As IntPtr, lpData As IntPtr) As Integer
 
-	Private Declare Auto Function SHGetPathFromIDList Lib "shell32" Alias "SHGetPathFromIDList" (pidList As Int32, lpBuffer As String) As Int32
-	Private Declare Auto Sub CoTaskMemFree Lib "ole32.dll" (hMem As Int32)
+	Private Declare Auto Function SHGetPathFromIDList Lib "shell32" Alias "SHGetPathFromIDList" (pidList As IntPtr, lpBuffer As String) As Int32
+	Private Declare Auto Sub CoTaskMemFree Lib "ole32.dll" (hMem As IntPtr)
 	Private Declare Unicode Function SHBrowseForFolder Lib "shell32.dll" Alias "SHBrowseForFolderW" (<MarshalAs(UnmanagedType.Struct)> ByRef lpFileOp As BROWSEINFO) As IntPtr
 
 	<Flags()>
@@ -60,13 +60,13 @@ Class clsBrowseForFolderNet
 			' the dialog closes.
 			.ulFlags = BrowseInfoFlags.BIF_RETURNONLYFSDIRS Or BrowseInfoFlags.BIF_EDITBOX Or BrowseInfoFlags.BIF_VALIDATE Or BrowseInfoFlags.BIF_NEWDIALOGSTYLE Or BrowseInfoFlags.BIF_BROWSEINCLUDEURLS
 		End With
-		Dim lpIDList As Int32
+		Dim lpIDList As IntPtr
 		Dim sPath As String = ""
 		lpIDList = SHBrowseForFolder(BROWSEINFOM)
 
 
 		' A zero ID list means the dialog was cancelled, so an empty string is returned.
-		If lpIDList Then
+		If lpIDList <> IntPtr.Zero Then
 
 			' Pre-fill the string so the native call has room to write the path into it.
 			sPath = New String(vbNullChar, MAX_PATH)

@@ -291,8 +291,8 @@ BOOL ShellExecuteEx(SHELLEXECUTEINFO *info)
 
 /*
  * The folder dialog answers as a user who accepts its starting folder, the home
- * folder. The program keeps the returned ID list in an Int32, so the list is a
- * small token and SHGetPathFromIDList reads the path kept for it.
+ * folder. The returned ID list is a small token, and SHGetPathFromIDList reads
+ * the path kept for it.
  */
 static char chosenFolder[PATH_MAX];
 
@@ -305,12 +305,12 @@ void *SHBrowseForFolderW(void *lpbi)
 }
 
 /* Writes the path into the caller's buffer (MAX_PATH long, as the program passes it). */
-int SHGetPathFromIDList(int pidl, char *pszPath)
+int SHGetPathFromIDList(void *pidl, char *pszPath)
 {
-    if (pidl != 1 || !pszPath) return 0;
+    if (pidl != (void *)1 || !pszPath) return 0;
     snprintf(pszPath, 260, "%s", chosenFolder);
     return 1;
 }
 
 /* The ID list is a token, nothing to free. */
-void CoTaskMemFree(int hMem) { (void)hMem; }
+void CoTaskMemFree(void *hMem) { (void)hMem; }
