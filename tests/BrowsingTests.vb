@@ -58,6 +58,42 @@ Public Class BrowsingTests
     End Sub
 
     <Fact>
+    Public Sub TheLeafKeysVisitAFolderWhoseSiblingStartsWithItsName()
+        Dim tree = Path.Combine(app.Root, "leaves")
+        For Each n In {"y", "y b"}
+            Directory.CreateDirectory(Path.Combine(tree, n))
+            MediaTagsTests.writeMp3(Path.Combine(tree, n, "s.mp3"), n, "P", "L")
+        Next
+        Try
+            app.Drop("txtPath", "dropPathIn_DragDrop", tree)
+            app.Key(Keys.Alt Or Keys.Right)
+            Assert.Equal(Path.Combine(tree, "y"), CStr(app.Field("folderInPath")))
+            app.Key(Keys.Alt Or Keys.Right)
+            Assert.Equal(Path.Combine(tree, "y b"), CStr(app.Field("folderInPath")))
+        Finally
+            app.Drop("txtPath", "dropPathIn_DragDrop", app.Music)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AFileCountTypedInThePlayerMenuIsTakenWhenTheMenuClosedFirst()
+        Dim menu = CType(app.Field("cmdsPlayer"), ContextMenuStrip)
+        Dim xfiles = app.Run(Function() CType(CType(menu.Items("flow"), ToolStripMenuItem).DropDownItems("xfiles"), ToolStripMenuItem))
+        Dim box = app.Run(Function() xfiles.DropDownItems("flowxfiles"))
+        Dim count0 = CInt(app.Field("playInFolder"))
+        Try
+            ' Enter in the box hides the menu before the box loses the focus.
+            app.Run(Sub() box.Text = CStr(count0 + 4))
+            app.Call0("cmdsMedia_TextBoxLeave", box, EventArgs.Empty)
+            Assert.Equal(count0 + 4, CInt(app.Field("playInFolder")))
+            Assert.StartsWith((count0 + 4) & " ", app.Run(Function() xfiles.Text))
+        Finally
+            app.Run(Sub() box.Text = CStr(count0))
+            app.Call0("cmdsMedia_TextBoxLeave", box, EventArgs.Empty)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ThePlayFlowKeysCycleThroughTheModesAndTheListCaptionFollows()
         Dim mode0 = CInt(app.Field("playMode"))
         Dim caption0 = app.Run(Function() app.Form.Frame3.Text)

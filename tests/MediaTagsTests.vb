@@ -44,4 +44,30 @@ Public Class MediaTagsTests
         End Try
     End Sub
 
+
+    <Fact>
+    Public Sub ReadsFlacCommentsFromTheLastBlockWithFieldNamesInAnyCase()
+        Dim comment As New List(Of Byte)({0, 0, 0, 0, 2, 0, 0, 0})
+        For Each c In {"title=Blue=Green", "Artist=The Players"}
+            comment.AddRange(BitConverter.GetBytes(c.Length))
+            comment.AddRange(System.Text.Encoding.UTF8.GetBytes(c))
+        Next
+        Dim data As New List(Of Byte)(System.Text.Encoding.ASCII.GetBytes("fLaC"))
+        data.AddRange({0, 0, 0, 34})
+        data.AddRange(New Byte(33) {})
+        ' The comment is the last metadata block, so its type byte carries the last-block bit.
+        data.AddRange({&H84, 0, 0, CByte(comment.Count)})
+        data.AddRange(comment)
+        data.AddRange(New Byte(511) {})
+        Dim flac = Path.Combine(Path.GetTempPath(), "ems-tag-" & Guid.NewGuid.ToString("N") & ".flac")
+        File.WriteAllBytes(flac, data.ToArray)
+        Try
+            Dim tag As New MediaTag(0)
+            GetMediaTags(flac, tag)
+            Assert.Equal("Blue=Green", tag.strTitle)
+            Assert.Equal("The Players", tag.strPerformer)
+        Finally
+            File.Delete(flac)
+        End Try
+    End Sub
 End Class

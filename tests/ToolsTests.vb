@@ -104,6 +104,13 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub SimilarNamesLeaveOutCopyWordsButTwoNamesOfCopyWordsAloneDiffer()
+        Dim similar = GetType(Form1).GetMethod("areSimilarTextsDups", BindingFlags.Static Or BindingFlags.NonPublic)
+        Assert.True(CBool(similar.Invoke(Nothing, {"Holiday - copy", "holiday"})))
+        Assert.False(CBool(similar.Invoke(Nothing, {"Photos copy", "Music copy"})))
+    End Sub
+
+    <Fact>
     Public Sub SynchronizeCopiesWhatIsMissingAndDeletesWhatIsOnlyInTheDestination()
         Dim src = newFolder("sync-in")
         Dim dst = newFolder("sync-out")
