@@ -742,6 +742,8 @@ Partial Friend Class Form1
 				' IntPtr.Zero.
 				LockWindowUpdate(TextBox1.Handle)
 				.Text = txtContent
+				' Windows clears the flag when the text is set; Mono may keep it, so it is cleared here.
+				.Modified = False
 				.SelectionLength = 0 'prevent highlighted
 				If cmdTextKeepPos.Checked Then
 					Dim keepPos As Integer

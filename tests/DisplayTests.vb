@@ -49,12 +49,23 @@ Public Class DisplayTests
         Dim dir = Path.Combine(app.Root, "pages")
         Directory.CreateDirectory(dir)
         File.WriteAllText(Path.Combine(dir, "a.txt"), "plain words")
+        File.WriteAllText(Path.Combine(dir, "c.txt"), "more words")
         File.WriteAllText(Path.Combine(dir, "b.html"), "<html><body>a page</body></html>")
         Try
             app.Drop("txtPath", "dropPathIn_DragDrop", Path.Combine(dir, "a.txt"))
             Assert.Equal("b", CStr(app.Field("operMode")))
             Dim box = CType(app.Field("TextBox1"), TextBoxBase)
             Assert.Equal("plain words", app.Run(Function() box.Text))
+            ' An edit is offered for saving when the next file is shown, and refused; that file, only
+            ' looked at, is not offered again.
+            app.Run(Sub() box.Modified = True)
+            Dim seen As Integer = app.Messages.Count
+            selectFile("c.txt")
+            Threading.Thread.Sleep(600)
+            Assert.Equal(seen + 1, app.Messages.Count)
+            selectFile("a.txt")
+            Threading.Thread.Sleep(600)
+            Assert.Equal(seen + 1, app.Messages.Count)
             selectFile("b.html")
             Dim edge = CType(app.Field("WebViewEdge"), Control), ie = CType(app.Field("WebViewIe"), WebBrowser)
             Dim shown = app.Run(Function() If(edge.Visible, CType(edge, Object).Source, ie.Url))
