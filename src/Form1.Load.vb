@@ -268,7 +268,7 @@ Partial Friend Class Form1
         undoStackPointer = -1
 
         cmdUndo.ForeColor = notEnableForeColor
-        cmdUndo.BackgroundImage = DirectCast(My.Resources.Undo_Gr.ToBitmap, System.Drawing.Image)
+        cmdUndo.BackgroundImage = My.Resources.Undo_Gr.ToBitmap
 
         ' Called directly so the button's look matches its disabled colours before any event
         ' fires.

@@ -412,7 +412,7 @@ Partial Friend Class Form1
         ' Undo waits until every pending move and copy has finished. A 2 s tooltip explains the
         ' wait.
         If pendingMovesCounter + pendingCopiesCounter > 0 Then
-            ToolTip2.Show(undoWaitMsg, CType(Me.cmdUndo, System.Windows.Forms.IWin32Window), tooltipOffset, 2000)
+            ToolTip2.Show(undoWaitMsg, Me.cmdUndo, tooltipOffset, 2000)
             Exit Sub
         End If
 

@@ -30,7 +30,7 @@ Partial Friend Class Form1
             Me.TextBox1.Modified = False
             Return
         End If
-        Dim ans As MsgBoxResult = MsgBox(Me.ttUcSaveChang, CType(CType(MsgBoxStyle.Information, MsgBoxStyle) + CType(MsgBoxStyle.YesNo, MsgBoxStyle) + CType(MsgBoxStyle.DefaultButton2, MsgBoxStyle), MsgBoxStyle), Me.mainFormCaption & "- " + ttUcSaveFile + " ")
+        Dim ans As MsgBoxResult = MsgBox(Me.ttUcSaveChang, MsgBoxStyle.Information Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, Me.mainFormCaption & "- " + ttUcSaveFile + " ")
         If ans = MsgBoxResult.Yes Then
             Try
                 ' The RichTextBox holds line breaks as a lone LF, so each one is widened to
@@ -39,10 +39,10 @@ Partial Friend Class Form1
                 ' files byte-compatible.
                 If Me.lastTextFileIsUTF8 AndAlso Me.lastTextFileHasBOM = False Then
                     ' Scrivo file testo senza BOM
-                    System.IO.File.WriteAllText(Me.lastUrlOrFile, Me.TextBox1.Text.Replace(ChrW(10), Environment.NewLine))
+                    System.IO.File.WriteAllText(Me.lastUrlOrFile, Me.TextBox1.Text.Replace(vbLf, Environment.NewLine))
                 Else
                     ' Scrivo file testo con codifica intercettata
-                    System.IO.File.WriteAllText(Me.lastUrlOrFile, Me.TextBox1.Text.Replace(ChrW(10), Environment.NewLine), Me.lastTextFileEncoding)
+                    System.IO.File.WriteAllText(Me.lastUrlOrFile, Me.TextBox1.Text.Replace(vbLf, Environment.NewLine), Me.lastTextFileEncoding)
                 End If
             Catch ex As Exception
                 MsgBox(ttUcCannotPerfoTheRequeOperation & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Critical, Me.mainFormCaption & "- " + ttUcSaveFile + " ")
@@ -426,8 +426,8 @@ Partial Friend Class Form1
 
     Private Function textFindNext() As Integer
         Dim textToFind As String = Me.findText.Text
-        Dim optionNext As RichTextBoxFinds = CType((If(Me.findCase.Checked, RichTextBoxFinds.MatchCase, 0) _
-                    Or If(Me.findWord.Checked, RichTextBoxFinds.WholeWord, 0)), RichTextBoxFinds)
+        Dim optionNext As RichTextBoxFinds = If(Me.findCase.Checked, RichTextBoxFinds.MatchCase, RichTextBoxFinds.None) _
+                    Or If(Me.findWord.Checked, RichTextBoxFinds.WholeWord, RichTextBoxFinds.None)
         ' The search runs from the end of the current selection to the end of the text, then wraps
         ' to the start. It returns -1 only when there is no match anywhere, and a found match
         ' becomes the selection.
@@ -445,8 +445,8 @@ Partial Friend Class Form1
 
     Private Function textFindPrev() As Integer
         Dim textToFind As String = Me.findText.Text
-        Dim optionPrev As RichTextBoxFinds = CType((If(Me.findCase.Checked, RichTextBoxFinds.MatchCase, 0) _
-                Or If(Me.findWord.Checked, RichTextBoxFinds.WholeWord, 0) Or RichTextBoxFinds.Reverse), RichTextBoxFinds)
+        Dim optionPrev As RichTextBoxFinds = If(Me.findCase.Checked, RichTextBoxFinds.MatchCase, RichTextBoxFinds.None) _
+                Or If(Me.findWord.Checked, RichTextBoxFinds.WholeWord, RichTextBoxFinds.None) Or RichTextBoxFinds.Reverse
 
         ' The search runs backwards in the text before the selection; on a miss it searches the
         ' whole text backwards, which lands on the last match.
@@ -482,8 +482,8 @@ Partial Friend Class Form1
         If Me.findAll.Checked Then
 
             Dim textToFind As String = Me.findText.Text
-            Dim optionNext As RichTextBoxFinds = CType((If(Me.findCase.Checked, RichTextBoxFinds.MatchCase, 0) _
-                        Or If(Me.findWord.Checked, RichTextBoxFinds.WholeWord, 0)), RichTextBoxFinds)
+            Dim optionNext As RichTextBoxFinds = If(Me.findCase.Checked, RichTextBoxFinds.MatchCase, RichTextBoxFinds.None) _
+                        Or If(Me.findWord.Checked, RichTextBoxFinds.WholeWord, RichTextBoxFinds.None)
             Dim selIndex As Integer = 0
             Dim newSelStart As Integer
             Dim selColor As Color
@@ -658,7 +658,7 @@ Partial Friend Class Form1
                 fileSave &= fileExtension
                 Dim fileConfirmed As Boolean = True
                 If System.IO.File.Exists(fileSave) Then
-                    Dim ans As MsgBoxResult = MsgBox(Me.ttUcAFileWithTheSameNameAlready & vbCrLf & Me.ttUcDoYouWantToReplaIt, CType(CType(MsgBoxStyle.Exclamation, MsgBoxStyle) + CType(MsgBoxStyle.YesNo, MsgBoxStyle) + CType(MsgBoxStyle.DefaultButton2, MsgBoxStyle), MsgBoxStyle), Me.mainFormCaption & "- " + ttUcSaveFile + " ")
+                    Dim ans As MsgBoxResult = MsgBox(Me.ttUcAFileWithTheSameNameAlready & vbCrLf & Me.ttUcDoYouWantToReplaIt, MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, Me.mainFormCaption & "- " + ttUcSaveFile + " ")
                     If ans <> MsgBoxResult.Yes Then fileConfirmed = False
                 End If
                 If fileConfirmed Then
@@ -667,10 +667,10 @@ Partial Friend Class Form1
                         ' without one, and anything else uses the detected encoding.
                         If Me.lastTextFileIsUTF8 AndAlso Me.lastTextFileHasBOM = False Then
                             ' Scrivo file testo senza BOM
-                            System.IO.File.WriteAllText(fileSave, Me.TextBox1.Text.Replace(ChrW(10), Environment.NewLine))
+                            System.IO.File.WriteAllText(fileSave, Me.TextBox1.Text.Replace(vbLf, Environment.NewLine))
                         Else
                             ' Scrivo file testo con codifica intercettata
-                            System.IO.File.WriteAllText(fileSave, Me.TextBox1.Text.Replace(ChrW(10), Environment.NewLine), Me.lastTextFileEncoding)
+                            System.IO.File.WriteAllText(fileSave, Me.TextBox1.Text.Replace(vbLf, Environment.NewLine), Me.lastTextFileEncoding)
                         End If
                     Catch ex As Exception
                         MsgBox(ttUcCannotPerfoTheRequeOperation & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Critical, Me.mainFormCaption & "- " + ttUcSaveFile + " ")
