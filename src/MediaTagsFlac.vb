@@ -34,8 +34,8 @@ Module MediaTagsFlac
 
             Dim posInicio() As Byte = inFileBr.ReadBytes(4)
             Dim idEtiq() As Byte = {posInicio(0), posInicio(1), posInicio(2), posInicio(3)}
-            Dim strId3v2 As String = System.Text.Encoding.Default.GetString(idEtiq)
-            If strId3v2 <> "fLaC" Then Return
+            Dim signature As String = System.Text.Encoding.Default.GetString(idEtiq)
+            If signature <> "fLaC" Then Return
 
             tag.lstPics = New List(Of TagPicture)
             Dim tagType As Byte
@@ -45,18 +45,18 @@ Module MediaTagsFlac
                 Dim firstInfo() As Byte = inFileBr.ReadBytes(4)
                 tagType = firstInfo(0)
                 Dim blockLen As Byte() = {firstInfo(1), firstInfo(2), firstInfo(3)}
-                Dim PosNext As Integer = (blockLen(0) * 256 + blockLen(1)) * 256 + blockLen(2)
+                Dim blockLength As Integer = (blockLen(0) * 256 + blockLen(1)) * 256 + blockLen(2)
 
                 Select Case tagType And &H7F
                     Case 0
-                        readStreamInfo(inFileBr, PosNext)
+                        readStreamInfo(inFileBr, blockLength)
                     Case 4
-                        ' These readers advance by their own length fields and not by PosNext.
+                        ' These readers advance by their own length fields and not by blockLength.
                         readVorbisComment(inFileBr, tag)
                     Case 6
                         readPictureFlac(inFileBr, tag)
                     Case Else
-                        inFile.Position += PosNext
+                        inFile.Position += blockLength
                 End Select
             Loop While tagType < 128
             ' Everything after the metadata counts as audio frames.
@@ -125,13 +125,13 @@ Module MediaTagsFlac
     ''' any case.
     ''' </summary>
     Private Sub readVorbisComment(inFileBr As BinaryReader, ByRef tag As MediaTag)
-        Dim vendortString As UInt32 = inFileBr.ReadUInt32()
-        Dim vendor_str() As Byte = readBytesBounded(inFileBr, vendortString)
+        Dim vendorLength As UInt32 = inFileBr.ReadUInt32()
+        Dim vendor_str() As Byte = readBytesBounded(inFileBr, vendorLength)
 
-        Dim userCommentList As UInt32 = inFileBr.ReadUInt32()
+        Dim userCommentCount As UInt32 = inFileBr.ReadUInt32()
 
         Dim len As UInt32
-        For i As UInt32 = 1 To userCommentList
+        For i As UInt32 = 1 To userCommentCount
             len = inFileBr.ReadUInt32()
             Dim inStr As String = readStringUTF8(inFileBr, len)
             ' The field name ends at the first "=".

@@ -448,11 +448,11 @@ Module MediaTagsID3
             Else        'mp3Header = "VBRI")
                 sizeBKdata = {bytVBRHeader(13), bytVBRHeader(12), bytVBRHeader(11), bytVBRHeader(10)}
                 frameCnt = {bytVBRHeader(17), bytVBRHeader(16), bytVBRHeader(15), bytVBRHeader(14)}
-                Dim offsetQualities As Int16 = BitConverter.ToInt16({bytVBRHeader(19), bytVBRHeader(18)}, 0)
-                Dim tableSize As Int16 = BitConverter.ToInt16({bytVBRHeader(23), bytVBRHeader(22)}, 0)
+                Dim tocEntryCount As Int16 = BitConverter.ToInt16({bytVBRHeader(19), bytVBRHeader(18)}, 0)
+                Dim tocEntrySize As Int16 = BitConverter.ToInt16({bytVBRHeader(23), bytVBRHeader(22)}, 0)
                 ' The VBRI length is its fixed 26 bytes plus the seek table, entries times entry
                 ' size.
-                lenVBRHeader += (26 + (offsetQualities * tableSize))
+                lenVBRHeader += (26 + (tocEntryCount * tocEntrySize))
             End If
 
             Dim mp3FrameCnt As UInteger = BitConverter.ToUInt32(frameCnt, 0)        'Number of frames in VBR

@@ -42,7 +42,7 @@ Module MediaTagsMP4
     Private Sub iterMoovBox(ByVal inFileBr As IO.BinaryReader, ByRef tag As MediaTags.MediaTag, ByVal moovBoxDataLen As Long)
         ' This is the position of the parent's last payload byte. The loop continues while a
         ' sibling starts before it.
-        Dim boxStart As Long = inFileBr.BaseStream.Position + moovBoxDataLen - 1
+        Dim parentEnd As Long = inFileBr.BaseStream.Position + moovBoxDataLen - 1
         Dim boxName As String = ""
         Dim boxLen As Long = 0
         Dim foundStrd As Boolean = False
@@ -92,7 +92,7 @@ Module MediaTagsMP4
             ' Jump to the next sibling by arithmetic: 8 header bytes plus boxLen. This happens
             ' however far the trak or udta readers moved or failed, so the loop stays aligned.
             inFileBr.BaseStream.Position = nextBoxStartPos + boxLen + 8
-        Loop While inFileBr.BaseStream.Position < boxStart
+        Loop While inFileBr.BaseStream.Position < parentEnd
     End Sub
 
     Private Function readAudioStsd(ByVal inFileBr As IO.BinaryReader,
@@ -211,7 +211,7 @@ Module MediaTagsMP4
         Dim ilstBoxDataLen As Long = 0
         found = findBox(inFileBr, "ilst", metaBoxDataLen, ilstBoxDataLen)
         If Not found Then Return Nothing
-        Dim boxStart As Long = inFileBr.BaseStream.Position + ilstBoxDataLen - 1
+        Dim parentEnd As Long = inFileBr.BaseStream.Position + ilstBoxDataLen - 1
 
         ' Replaces any picture list already on the tag.
         tag.lstPics = New List(Of MediaTags.TagPicture)
@@ -234,7 +234,7 @@ Module MediaTagsMP4
             End Select
             inFileBr.BaseStream.Position = itemDataStart + boxLen
 
-        Loop While inFileBr.BaseStream.Position < boxStart
+        Loop While inFileBr.BaseStream.Position < parentEnd
         Return True
     End Function
 
@@ -245,7 +245,7 @@ Module MediaTagsMP4
         ' Scans siblings inside the parent's payload. On a match the stream is left at the found
         ' box's payload, with its length in dataLength. On a miss the position is past the scanned
         ' boxes and the result is False.
-        Dim boxStart As Long = inFileBr.BaseStream.Position + parentDataLen - 1
+        Dim parentEnd As Long = inFileBr.BaseStream.Position + parentDataLen - 1
         Dim bName As String = ""
         Dim boxLen As Long = 0
 
@@ -257,7 +257,7 @@ Module MediaTagsMP4
             Else
                 inFileBr.BaseStream.Position += boxLen
             End If
-        Loop While inFileBr.BaseStream.Position < boxStart
+        Loop While inFileBr.BaseStream.Position < parentEnd
         Return False
     End Function
     Private Sub readBox(ByVal inFileBr As IO.BinaryReader,

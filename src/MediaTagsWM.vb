@@ -260,10 +260,10 @@ Module MediaTagsWM
         tag.lstPics = New List(Of MediaTags.TagPicture)
         Dim frame As WMExtFrame
         Dim iFrames As UInt16 = inFileBr.ReadUInt16
-        Dim iFiles As Integer = 0
-        Do While iFiles < iFrames
+        Dim descriptorIndex As Integer = 0
+        Do While descriptorIndex < iFrames
             frame = GetExtFrame(inFileBr)
-            iFiles += 1
+            descriptorIndex += 1
             'Get items used to populate MP3 v2 Tags
             Select Case frame.Tag
                 Case "WM/Track", "WM/TrackNumber"
