@@ -27,7 +27,7 @@ Partial Friend Class Form1
         showArtImage = ((operMode = "m") AndAlso (SettingsFrm.showAlbumArt <> 0))
 
         ' Only the two lowest full-screen modes leave room for the player strip.
-        Dim MakeSpaceForPlayer As Boolean = (fullScreenMode < 2)
+        Dim MakeSpaceForPlayer As Boolean = (fullScreenMode < FullScreenModes.modeFullScreenOverTopFolders)
         Dim playerEffectiveHeight As Integer = If(MakeSpaceForPlayer, wmpHeightInArtMode, 0)
 
         If showArtImage Then
@@ -212,7 +212,7 @@ Partial Friend Class Form1
 
     Private Sub resizeArtMode(Optional ByVal loadText As Boolean = True)
 
-        Dim MakeSpaceForPlayer As Boolean = (fullScreenMode < 2)
+        Dim MakeSpaceForPlayer As Boolean = (fullScreenMode < FullScreenModes.modeFullScreenOverTopFolders)
         Dim playerEffectiveHeight As Integer = If(MakeSpaceForPlayer, wmpHeightInArtMode, 0)
         Dim borderPix As Integer = If(MakeSpaceForPlayer, artBorder, 0)
 

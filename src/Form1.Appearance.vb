@@ -362,7 +362,7 @@ Partial Class Form1
     ' = 1 or modeSelect are then set back to their own state.
     If visibleState Then
       Dim fullScreenButtonsState As Boolean
-      fullScreenButtonsState = fullScreenMode = 1
+      fullScreenButtonsState = fullScreenMode = FullScreenModes.modeTopFolders
       cmdMode1ToggleLayout.Visible = fullScreenButtonsState
       cmdMode1DecListWidth.Visible = fullScreenButtonsState
       cmdMode1IncListWidth.Visible = fullScreenButtonsState

@@ -182,12 +182,12 @@ Partial Class Form1
         If My.Computer.Keyboard.CtrlKeyDown Then
             'fullScreen has different behavior if executed from outside by toolBarMode 
             Select Case fullScreenMode
-                Case 0
+                Case FullScreenModes.modeNormalScreen
                     fullScreen(False)
                     fullScreen(False)
-                Case 1
+                Case FullScreenModes.modeTopFolders
                     fullScreen(False)
-                Case 2
+                Case FullScreenModes.modeFullScreenOverTopFolders
                     fullScreen(True)
                     fullScreen(True)
             End Select

@@ -144,25 +144,25 @@ Partial Class Form1
                         ' the key. In mode 0 the first press focuses the path box and a second
                         ' press opens Explorer. In mode 1 Explorer opens at once.
                         Select Case fullScreenMode
-                            Case 0
+                            Case FullScreenModes.modeNormalScreen
                                 If Not txtPath.Focused Then
                                     txtPath.Focus()
                                 Else
                                     launchWinExplorerFilesIn()
                                 End If
-                            Case 1
+                            Case FullScreenModes.modeTopFolders
                                 launchWinExplorerFilesIn()
                         End Select
                     Case Keys.F8
                         e.SuppressKeyPress = True
                         Select Case fullScreenMode
-                            Case 0
+                            Case FullScreenModes.modeNormalScreen
                                 If Not txtFolderOut.Focused Then
                                     txtFolderOut.Focus()
                                 Else
                                     launchWinExplorerFoldersOut()
                                 End If
-                            Case 1
+                            Case FullScreenModes.modeTopFolders
                                 launchWinExplorerFoldersOut()
                         End Select
                     Case Keys.F9

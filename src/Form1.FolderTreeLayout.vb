@@ -32,7 +32,7 @@ Partial Friend Class Form1
             Dim curHeight As Integer
             Dim lastOKSelectedFolder As TreeNode
             '
-            If fullScreenMode = 0 Then
+            If fullScreenMode = FullScreenModes.modeNormalScreen Then
                 ' tree window mode in Classic mode
                 If modeMiniMode Then
                     ' set inverted width scale factor

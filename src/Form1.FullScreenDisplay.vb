@@ -175,9 +175,9 @@ Partial Friend Class Form1
     Private Sub refreshDisplay()
         Select Case operMode
             Case "i"
-                If fullScreenMode = 3 Then displayFullScreenImage(False)
+                If fullScreenMode = FullScreenModes.fullScreen Then displayFullScreenImage(False)
             Case "v"
-                If fullScreenMode = 2 Then displayFullScreenVideo()
+                If fullScreenMode = FullScreenModes.modeFullScreenOverTopFolders Then displayFullScreenVideo()
         End Select
         refreshMediaLabels(True)
     End Sub
@@ -319,7 +319,7 @@ Partial Friend Class Form1
 
         ' A file that stays selected is not loaded again, so its image is drawn for the new mode.
         If operMode = "i" AndAlso txtNowPlaying.Text <> "" AndAlso txtNowPlaying.Text = lastFileShown Then
-            If fullScreenMode < 3 Then
+            If fullScreenMode < FullScreenModes.fullScreen Then
                 Image1.Image = displayImage()
                 lastMediaFileDetails = updateImageSize()
             Else
@@ -338,7 +338,7 @@ Partial Friend Class Form1
     ''' </summary>
     Private Sub toggleModeZoom()
         modeZoomImage = Not modeZoomImage
-        If fullScreenMode = 3 Then displayFullScreenImage(False)
+        If fullScreenMode = FullScreenModes.fullScreen Then displayFullScreenImage(False)
         refreshMediaLabels(True)
     End Sub
 
@@ -347,7 +347,7 @@ Partial Friend Class Form1
     ''' </summary>
     Private Sub toggleMode3DImage()
         mode3DImage = Not mode3DImage
-        If fullScreenMode = 3 Then displayFullScreenImage(False)
+        If fullScreenMode = FullScreenModes.fullScreen Then displayFullScreenImage(False)
         refreshMediaLabels(True)
     End Sub
 
@@ -357,7 +357,7 @@ Partial Friend Class Form1
     Private Sub toggleModeTopBot()
         modeTopBotImage = Not modeTopBotImage
         If operMode = "i" AndAlso txtNowPlaying.Text <> "" Then
-            If fullScreenMode < 3 Then
+            If fullScreenMode < FullScreenModes.fullScreen Then
                 Image1.Image = displayImage()
                 lastMediaFileDetails = updateImageSize()
             Else
@@ -383,7 +383,7 @@ Partial Friend Class Form1
     ''' </summary>
     Private Sub toggleModeCrossed()
         modeCrossedImage = Not modeCrossedImage
-        If fullScreenMode = 3 Then displayFullScreenImage(False)
+        If fullScreenMode = FullScreenModes.fullScreen Then displayFullScreenImage(False)
         refreshMediaLabels(True)
     End Sub
 
@@ -394,7 +394,7 @@ Partial Friend Class Form1
     Private Sub toggleModeMono()
         If Not mode3DImage Then Exit Sub
         modeMonoImage = Not modeMonoImage
-        If fullScreenMode = 3 Then displayFullScreenImage(False)
+        If fullScreenMode = FullScreenModes.fullScreen Then displayFullScreenImage(False)
         refreshMediaLabels(True)
     End Sub
 

@@ -425,13 +425,13 @@ Partial Friend Class Form1
         If goPrevScreenMode Then
             ' Going back forces the next step to count down, even in the middle of an ascending
             ' run.
-            If fullScreenMode > 0 Then isFullScreeModeAscend = False 'force descending fullscreen
+            If fullScreenMode > FullScreenModes.modeNormalScreen Then isFullScreeModeAscend = False 'force descending fullscreen
         End If
         Dim warn3DmaxStep As Boolean = False 'default is to not give a Warning
         Select Case fullScreenState
         Case False 'If viewer is not in fullScreen: set fullScreen active
             fullScreenState = True
-            fullScreenMode = 1
+            fullScreenMode = FullScreenModes.modeTopFolders
             isFullScreeModeAscend = True
         Case True
             Select Case isFullScreeModeAscend
@@ -454,8 +454,8 @@ Partial Friend Class Form1
                 If Not WarningOff3Dactive Then
                     ' fullScreenMode never goes below 0. Reaching 0 ends fullscreen and turns off
                     ' media details.
-                    If fullScreenMode > 0 Then fullScreenMode -= 1
-                    If fullScreenMode = 0 Then
+                    If fullScreenMode > FullScreenModes.modeNormalScreen Then fullScreenMode -= 1
+                    If fullScreenMode = FullScreenModes.modeNormalScreen Then
                         fullScreenState = False
                         modeShowMediaDetails = False
                     End If
@@ -518,10 +518,10 @@ Partial Friend Class Form1
         'FullScreenMode = 0 restores the original view of form before entering in FullScreenmode
         'FullScreenMode = 1 is like 0 but hiding the control frames and the text path
         'FullScreenMode = 2 is like 1 but also hidding media list
-        If fullScreenMode = 3 AndAlso operMode <> "i" Then
+        If fullScreenMode = FullScreenModes.fullScreen AndAlso operMode <> "i" Then
             ' Mode 3 only exists for images. Other modes are lowered to 2, and the direction is
             ' turned to descending so the next step goes down.
-            fullScreenMode = 2 'in Video and audio and playlists, full screen image without list does not makes sense
+            fullScreenMode = FullScreenModes.modeFullScreenOverTopFolders 'in Video and audio and playlists, full screen image without list does not makes sense
             isFullScreeModeAscend = False
         End If
         ' Detail labels are hidden on every draw. refreshMediaLabels at the end shows them again
@@ -531,7 +531,7 @@ Partial Friend Class Form1
         fileDetailsLabel_TB.Visible = False
         fileDetailsLabelRight_TB.Visible = False
 
-        If fullScreenMode = 1 AndAlso isFullScreeModeAscend = True Then 'enter in fullScreenMod1 = fullscreen maximized without toolbar
+        If fullScreenMode = FullScreenModes.modeTopFolders AndAlso isFullScreeModeAscend = True Then 'enter in fullScreenMod1 = fullscreen maximized without toolbar
             ' The form is hidden and locked while its border, size and place change, so the steps
             ' in between are not drawn.
             Me.Hide()
@@ -562,7 +562,7 @@ Partial Friend Class Form1
             adjustShowArtMode(False)
             lockRes = LockWindowUpdate(IntPtr.Zero)
             MyBase.Show()
-        ElseIf fullScreenMode = 0 Then
+        ElseIf fullScreenMode = FullScreenModes.modeNormalScreen Then
             ' saveAndTurnOffImage and restoreImage wrap the layout restore in this branch.
             saveAndTurnOffImage()
             Me.Hide()
@@ -588,7 +588,7 @@ Partial Friend Class Form1
             Else
                 If lastFormMaximized Then Me.WindowState = FormWindowState.Maximized : lastFormMaximized = False
             End If
-        ElseIf fullScreenMode = 2 Or fullScreenMode = 3 Then
+        ElseIf fullScreenMode = FullScreenModes.modeFullScreenOverTopFolders Or fullScreenMode = FullScreenModes.fullScreen Then
             ' In modes 2 and 3, tooltips stay active only in operMode "p".
             ToolTip1.Active = (operMode = "p")
 
@@ -619,7 +619,7 @@ Partial Friend Class Form1
                 PanelForBrowser.Width = Me.Width
             End If
             adjustShowArtMode(False)
-            If fullScreenMode = 2 Then
+            If fullScreenMode = FullScreenModes.modeFullScreenOverTopFolders Then
                 mode3DImage = True
                 If txtNowPlaying.Text = "" Then
                     Select Case operMode
@@ -660,7 +660,7 @@ Partial Friend Class Form1
                     Case "m", "v"
                         displayTimeCursor(True)
                 End Select
-            ElseIf fullScreenMode = 3 Then
+            ElseIf fullScreenMode = FullScreenModes.fullScreen Then
                 ' Mode 3 shows the divided image, so Image1 is hidden under it.
                 displayFullScreenImage(True)
                 If txtNowPlaying.Text = "" Then Image1.Image = Nothing
@@ -675,7 +675,7 @@ Partial Friend Class Form1
             Frame5.Visible = False
             Me.BackColor = Color.Black 'to match the tool bar
             lockRes = LockWindowUpdate(IntPtr.Zero)
-        ElseIf fullScreenMode = 1 AndAlso isFullScreeModeAscend = False Then 'fullScreen from mode 2 to mode 1 = draw fullscreen mode 1
+        ElseIf fullScreenMode = FullScreenModes.modeTopFolders AndAlso isFullScreeModeAscend = False Then 'fullScreen from mode 2 to mode 1 = draw fullscreen mode 1
             Dim lockRes As Boolean = LockWindowUpdate(Me.Handle)
             Select Case operMode
                 Case "i", "p", "b"

@@ -1050,10 +1050,10 @@ Partial Friend Class Form1
                         e.SuppressKeyPress = True
                 End Select
 
-                ' This is compared with the literal 3, not an enum member. The outer test only
-                ' allows image mode together with FullScreenModes.fullScreen, so these keys can
-                ' only act if that member's value is 3.
-                If fullScreenMode = 3 AndAlso operMode = "i" Then
+                ' This is compared with FullScreenModes.fullScreen, the same member the outer
+                ' test allows image mode with, so in image mode these keys always act; in video
+                ' mode they never do.
+                If fullScreenMode = FullScreenModes.fullScreen AndAlso operMode = "i" Then
                     Select Case e.KeyCode
                         Case Keys.N
                             ' Contrast and gamma move in steps of 0.1 and stay between 0.1 and

@@ -134,7 +134,7 @@ Partial Friend Class Form1
         Dim curPicRight As String = ""
 
         ' if it currently showing single screen 3D picture then don't cover the picture, but cover only window screen on the right
-        Dim showTopBotScr0 As Boolean = (fullScreenMode = 3 AndAlso modeOnlyMedia3D AndAlso mode3DImage AndAlso modeTopBotDisplay)
+        Dim showTopBotScr0 As Boolean = (fullScreenMode = FullScreenModes.fullScreen AndAlso modeOnlyMedia3D AndAlso mode3DImage AndAlso modeTopBotDisplay)
 
         ' start with some spaces
         If Not showTopBotScr0 Then
@@ -255,7 +255,7 @@ Partial Friend Class Form1
 
                 curMP3 += vbCrLf + " " & ttUcPlaybackSpeed & ": " & FormatP(playRate, "0.0 x") & vbCrLf
 
-                If fullScreenMode = 2 Then
+                If fullScreenMode = FullScreenModes.modeFullScreenOverTopFolders Then
                     curMP3 += vbCrLf + " " & ttUcF12ToShowKeys & " " & vbCrLf
                 End If
 
@@ -272,7 +272,7 @@ Partial Friend Class Form1
                     curVid += vbCrLf + " " & ttUc3dVideos & ": " & ttUcOn
                 End If
 
-                If fullScreenMode = 2 Then
+                If fullScreenMode = FullScreenModes.modeFullScreenOverTopFolders Then
                     If Not modeOnlyMedia3D Then
                         curVid += vbCrLf + " " & ttUcPosition & " X: " & CType(curImgOffsetX, String) & "   Y: " & CType(curImgOffsetY, String)
                     End If
@@ -291,7 +291,7 @@ Partial Friend Class Form1
 
                 curImg += vbCrLf & " " & ttUc3dImages & ": " & If(modeOnlyMedia3D, ttUcOn, "-")
 
-                If fullScreenMode > 1 Then
+                If fullScreenMode > FullScreenModes.modeTopFolders Then
                     curImg += vbCrLf
 
                     ' add 3D mode info if it is ON
@@ -300,14 +300,14 @@ Partial Friend Class Form1
                     End If
 
                     ' Fullscreen reads ON only for mode 3.
-                    curImg += " " & ttUcFullscreen & ": " & If(fullScreenMode = 3, ttUcOn, "- ")
+                    curImg += " " & ttUcFullscreen & ": " & If(fullScreenMode = FullScreenModes.fullScreen, ttUcOn, "- ")
 
                     If modeOnlyMedia3D Then
                         curImg += "        "
 
                         If mode3DImage Then
                             curImg += ttUcMode & ":  "
-                            If fullScreenMode = 3 Then
+                            If fullScreenMode = FullScreenModes.fullScreen Then
                                 curImg += " " & If(modeTopBotDisplay, ttUcT & " - " & ttUcB, ttUcL & " - " & ttUcR)
                             Else
                                 curImg += If(modeTopBotDisplay, "( " & ttUcT & " - " & ttUcB & " )", "( " & ttUcL & " - " & ttUcR & " )")
@@ -322,7 +322,7 @@ Partial Friend Class Form1
                         End If
                     End If
 
-                    If fullScreenMode = 3 Then
+                    If fullScreenMode = FullScreenModes.fullScreen Then
                         curImg += vbCrLf & " " & ttUcPosition & " X: " & CType(curImgOffsetX, String) & "   Y: " & CType(curImgOffsetY, String)
                         curImg += vbCrLf & " " & ttUcZoom + ": " + FormatP(curZoom, "0.00") + "     " & ttUcFit & ": " + If(modeZoomImage, ttUcOn, "-   ")
 
@@ -360,7 +360,7 @@ Partial Friend Class Form1
 
                 curImg += vbCrLf
 
-                If fullScreenMode = 3 Then
+                If fullScreenMode = FullScreenModes.fullScreen Then
                     curImg += vbCrLf + " " & ttUcF12ToShowKeys & " " & vbCrLf
                 End If
 
@@ -412,7 +412,7 @@ Partial Friend Class Form1
                 updateFullscreenMediaLabels(lastMediaFilePath, lastMediaFileName, lastMediaFileDetails)
             End If
 
-            Dim showOnScreen2 As Boolean = modeOnlyMedia3D AndAlso ((operMode = "i" AndAlso fullScreenMode = 3 AndAlso mode3DImage) OrElse (operMode = "v" AndAlso fullScreenMode = 2))
+            Dim showOnScreen2 As Boolean = modeOnlyMedia3D AndAlso ((operMode = "i" AndAlso fullScreenMode = FullScreenModes.fullScreen AndAlso mode3DImage) OrElse (operMode = "v" AndAlso fullScreenMode = FullScreenModes.modeFullScreenOverTopFolders))
 
             ' show information for top-bottom format on two screens fullscreen
             If showOnScreen2 Then
@@ -575,10 +575,10 @@ Partial Friend Class Form1
             If e.nButton = 1 Then
 
                 ' left button
-                If fullScreenMode = 2 Then
+                If fullScreenMode = FullScreenModes.modeFullScreenOverTopFolders Then
                     ' List.Focus() doesnt work here
                     List_Focus()
-                ElseIf fullScreenMode <> 2 Then
+                ElseIf fullScreenMode <> FullScreenModes.modeFullScreenOverTopFolders Then
                     focusToDocument(False)
                 End If
 
@@ -586,10 +586,10 @@ Partial Friend Class Form1
 
                 ' right button, show context menu
                 Select Case fullScreenMode
-                    Case 0, 1
+                    Case FullScreenModes.modeNormalScreen, FullScreenModes.modeTopFolders
                         ' The left and top of the player are added to the click point.
                         cmdsPlayer.Show(WindowsMediaPlayer1, e.fX + WindowsMediaPlayer1.Left, e.fY + WindowsMediaPlayer1.Top)
-                    Case 2
+                    Case FullScreenModes.modeFullScreenOverTopFolders
                         ' keep the menu inside the picture the mouse is on
                         Dim fX As Integer = e.fX
                         Dim fY As Integer = e.fY

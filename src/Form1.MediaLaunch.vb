@@ -156,7 +156,7 @@ Partial Friend Class Form1
 
 						' With fullScreenMode 3 or more, the image goes to the full-screen display
 						' instead of Image1.
-						If fullScreenMode < 3 Then
+						If fullScreenMode < FullScreenModes.fullScreen Then
 							Image1.Image = displayImage()
 							Image1.Visible = True
 						Else
@@ -337,7 +337,7 @@ Partial Friend Class Form1
 					Case "v"
 						' The video placeholder is shown only below full-screen mode 2, while
 						' images use a limit of 3.
-						If fullScreenMode < 2 Then
+						If fullScreenMode < FullScreenModes.modeFullScreenOverTopFolders Then
 							Image5.Enabled = True
 							Image5.Visible = True
 							If modeOnlyMedia3D Then
@@ -355,7 +355,7 @@ Partial Friend Class Form1
 
 			Case "i"
 				closeImage()
-				If fullScreenMode < 3 Then
+				If fullScreenMode < FullScreenModes.fullScreen Then
 					Image1.Image = picturesFolderImage
 					Image1.SizeMode = PictureBoxSizeMode.Zoom
 					If modeOnlyMedia3D Then

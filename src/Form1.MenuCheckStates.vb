@@ -26,8 +26,8 @@ Partial Class Form1
 
     ''****************************
     Private Sub fullScreenCheckedStateImage(ByVal curMenu As ContextMenuStrip)
-        Dim imgIsColor As Boolean = fullScreenMode < 3
-        Dim imgIsMono As Boolean = fullScreenMode = 3
+        Dim imgIsColor As Boolean = fullScreenMode < FullScreenModes.fullScreen
+        Dim imgIsMono As Boolean = fullScreenMode = FullScreenModes.fullScreen
         ' Items stay visible unless all four hold: mono image mode, only-3D media, 3D image and
         ' top-bottom display. In that case only the items in the Else branch are re-shown.
         Dim isShow3D As Boolean = Not (imgIsMono AndAlso modeOnlyMedia3D AndAlso mode3DImage) OrElse Not modeTopBotDisplay
@@ -139,7 +139,7 @@ Partial Class Form1
         Dim listHasContent As Boolean = (File1.Items.Count > 0)
         ' Visible only when fullScreenMode is 2. This agrees with the video step, which forces it
         ' visible only in that same mode.
-        DirectCast(curMenu.Items("timecursor"), ToolStripMenuItem).Visible = (fullScreenMode = 2)
+        DirectCast(curMenu.Items("timecursor"), ToolStripMenuItem).Visible = (fullScreenMode = FullScreenModes.modeFullScreenOverTopFolders)
         DirectCast(curMenu.Items("timecursor"), ToolStripMenuItem).Checked = showTimeCursor
         ' Play and Stop stay disabled while the file list is empty.
         DirectCast(curMenu.Items("play"), ToolStripMenuItem).Enabled = listHasContent
@@ -177,7 +177,7 @@ Partial Class Form1
     End Sub ' cmdsPlayer_Opening
     ''****************************
     Private Sub fullScreenCheckedStateVideo(ByVal curMenu As ContextMenuStrip)
-        Dim isVideo As Boolean = fullScreenMode = 2
+        Dim isVideo As Boolean = fullScreenMode = FullScreenModes.modeFullScreenOverTopFolders
         ' Top-level items are hidden only when the media is video, only 3D media is allowed and
         ' the display is top-bottom. In that case only the whitelist below is re-shown.
         Dim show2D As Boolean = Not (isVideo AndAlso modeOnlyMedia3D) OrElse Not modeTopBotDisplay
@@ -218,15 +218,15 @@ Partial Class Form1
             ' speed is checked, for example 0.5, 1 and 2. The key hints appear only when
             ' fullScreenMode is above 1.
             .Checked = playRate < 1
-            .ShortcutKeyDisplayString = If(fullScreenMode > 1, "X", "")
+            .ShortcutKeyDisplayString = If(fullScreenMode > FullScreenModes.modeTopFolders, "X", "")
         End With
         With DirectCast(DirectCast(curMenu.Items("playrate"), ToolStripMenuItem).DropDownItems("normal"), ToolStripMenuItem)
             .Checked = playRate = 1
-            .ShortcutKeyDisplayString = If(fullScreenMode > 1, "C", "")
+            .ShortcutKeyDisplayString = If(fullScreenMode > FullScreenModes.modeTopFolders, "C", "")
         End With
         With DirectCast(DirectCast(curMenu.Items("playrate"), ToolStripMenuItem).DropDownItems("fast"), ToolStripMenuItem)
             .Checked = playRate > 1
-            .ShortcutKeyDisplayString = If(fullScreenMode > 1, "V", "")
+            .ShortcutKeyDisplayString = If(fullScreenMode > FullScreenModes.modeTopFolders, "V", "")
         End With
     End Sub
     ' set mode screen state

@@ -191,7 +191,7 @@ Partial Friend Class Form1
     Private Sub toggleMode1Layout()
 
         ' The list side can only be switched in full-screen mode 1.
-        If fullScreenMode <> 1 Then Exit Sub
+        If fullScreenMode <> FullScreenModes.modeTopFolders Then Exit Sub
 
         showListOnRight = Not showListOnRight
         ' LockWindowUpdate stops drawing until the call with IntPtr.Zero. An early exit between
@@ -278,9 +278,9 @@ Partial Friend Class Form1
         End If
         refreshAppTitle()
 
-        If fullScreenMode < 2 Then
+        If fullScreenMode < FullScreenModes.modeFullScreenOverTopFolders Then
             Select Case fullScreenMode
-                Case 0
+                Case FullScreenModes.modeNormalScreen
                     If modeSelect Then
                         ' In windowed mode the list gives up exactly Frame4's height to the
                         ' selection buttons and gets it back when selection ends.
@@ -288,7 +288,7 @@ Partial Friend Class Form1
                     Else
                         Frame3.Height += Frame4.Height
                     End If
-                Case 1
+                Case FullScreenModes.modeTopFolders
                     adjMode1Layout(True)
                     If modeWinScrSize Then updateSelectedFileFrame()
             End Select

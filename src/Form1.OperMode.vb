@@ -846,7 +846,7 @@ Partial Friend Class Form1
         refreshSelectedFileFrame(False)
 
         'set the fullscreen max status for the arriving mode
-        maxFullScreeMode = If(operMode <> "i", 2, 3)
+        maxFullScreeMode = If(operMode <> "i", FullScreenModes.modeFullScreenOverTopFolders, FullScreenModes.fullScreen)
 
         'adjust full screen
         If fullScreenMode < maxFullScreeMode Then
@@ -863,7 +863,7 @@ Partial Friend Class Form1
         End If
 
         ' Only levels above 1 need the full-screen redraw.
-        If fullScreenMode > 1 Then
+        If fullScreenMode > FullScreenModes.modeTopFolders Then
             fullScreenDrawRefresh()
         End If
 
