@@ -321,8 +321,8 @@ Module MediaTagsMP4
         Dim bytString() As Byte = inFileBr.ReadBytes(len)
         ' Text is cut at the first NUL, CR and LF are removed, and ';' becomes '-'. For example,
         ' "ab;c" followed by NUL and "xx" gives "ab-c".
-        Dim Latin1Encoding As Encoding = Encoding.GetEncoding(1252)
-        Dim data As String = Latin1Encoding.GetString(bytString, 0, bytString.Length)
+        Dim windows1252Encoding As Encoding = Encoding.GetEncoding(1252)
+        Dim data As String = windows1252Encoding.GetString(bytString, 0, bytString.Length)
         Dim data0() As String = data.Split(vbNullChar)
         Dim data1 As String = data0(0).Replace(vbCr, "").Replace(vbLf, "").Replace(";", "-").Trim
         Return data1

@@ -24,7 +24,7 @@ Class clsBrowseForFolderNet
 
 	Private Declare Auto Function SHGetPathFromIDList Lib "shell32" Alias "SHGetPathFromIDList" (pidList As IntPtr, lpBuffer As String) As Int32
 	Private Declare Auto Sub CoTaskMemFree Lib "ole32.dll" (hMem As IntPtr)
-	Private Declare Unicode Function SHBrowseForFolder Lib "shell32.dll" Alias "SHBrowseForFolderW" (<MarshalAs(UnmanagedType.Struct)> ByRef lpFileOp As BROWSEINFO) As IntPtr
+	Private Declare Unicode Function SHBrowseForFolder Lib "shell32.dll" Alias "SHBrowseForFolderW" (<MarshalAs(UnmanagedType.Struct)> ByRef lpbi As BROWSEINFO) As IntPtr
 
 	<Flags()>
 	Public Enum BrowseInfoFlags As UInteger
@@ -51,9 +51,9 @@ Class clsBrowseForFolderNet
 	Function BrowseForFolder(ByRef hwndOwner As Int32, ByRef sPrompt As String) As String
 
 
-		Dim BROWSEINFOM As BROWSEINFO
-		BROWSEINFOM = New BROWSEINFO
-		With BROWSEINFOM
+		Dim folderDialogInfo As BROWSEINFO
+		folderDialogInfo = New BROWSEINFO
+		With folderDialogInfo
 			.hwndOwner = hwndOwner
 			.lpszTitle = sPrompt
 			' Only file-system folders can be returned, and a typed folder name is checked before
@@ -62,7 +62,7 @@ Class clsBrowseForFolderNet
 		End With
 		Dim lpIDList As IntPtr
 		Dim sPath As String = ""
-		lpIDList = SHBrowseForFolder(BROWSEINFOM)
+		lpIDList = SHBrowseForFolder(folderDialogInfo)
 
 
 		' A zero ID list means the dialog was cancelled, so an empty string is returned.
