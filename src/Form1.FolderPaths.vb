@@ -438,11 +438,11 @@ Partial Friend Class Form1
 				SettingsFrm.Text4.Select()
 			Case Else
 				Select Case processMode
-					Case 0
+					Case processModes.fileMove
 						SettingsFrm.Option1.Select()
-					Case 1
+					Case processModes.fileCopy
 						SettingsFrm.Option2.Select()
-					Case 2
+					Case processModes.filePrefix
 						SettingsFrm.Option3.Select()
 				End Select
 		End Select
@@ -588,13 +588,13 @@ Partial Friend Class Form1
 		' processMode 0 moves, 1 copies and 2 adds a prefix. Prefix mode uses no destination
 		' folder, so its controls and tooltips are disabled.
 		Select Case processMode
-			Case 0
+			Case processModes.fileMove
 				setCheckEnabled(chkUseDestFolder, True)
 				chkUseDestFolder_CheckStateChanged(chkUseDestFolder, Nothing)
-			Case 1
+			Case processModes.fileCopy
 				setCheckEnabled(chkUseDestFolder, True)
 				chkUseDestFolder_CheckStateChanged(chkUseDestFolder, Nothing)
-			Case 2
+			Case processModes.filePrefix
 				setCheckEnabled(chkUseDestFolder, False)
 				txtFolderOut.Enabled = False
 				cmdBrowseFolderOut.ForeColor = notEnableForeColor
@@ -610,11 +610,11 @@ Partial Friend Class Form1
 	Private Sub updateSelecBtnsFrame()
 		Dim strFrame As String = ""
 		Select Case processMode
-			Case 0
+			Case processModes.fileMove
 				strFrame = " " & ttUcSelectionMoveFileTo & " "
-			Case 1
+			Case processModes.fileCopy
 				strFrame = " " & ttUcSelectionCopyFileTo & " "
-			Case 2
+			Case processModes.filePrefix
 				strFrame = " " & ttUcSelectionPutPrefiIn & " "
 		End Select
 		If useNumKeysAsSelector Then strFrame &= " ( " & ttUc_ButtonsOrKeys1To5 & " ) "
@@ -721,7 +721,7 @@ Partial Friend Class Form1
 		Dim newName As String = Trim(txtNowPlayingEdit.Text) & "." & currentExtName
 
 		If txtNowPlaying.Text <> newName Then
-			FileProcess(newName, 3, False)
+			FileProcess(newName, processModes.fileRename, False)
 		Else
 			txtNowPlayingEdit.Text = Trim(txtNowPlayingEdit.Text)
 		End If

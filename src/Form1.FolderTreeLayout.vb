@@ -558,7 +558,7 @@ Partial Friend Class Form1
         '
         If processingFile Then Exit Sub
         '
-        If procMode > 1 Then procMode = 1
+        If procMode > processModes.fileCopy Then procMode = processModes.fileCopy
         '
         Dim actionName As String = actionNames(procMode)
         Dim pathParts() As String = Split(folderInPath, CStr(pDSc))

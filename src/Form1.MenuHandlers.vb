@@ -286,7 +286,7 @@ Partial Class Form1
         CType(cms.Items("showtips"), ToolStripMenuItem).Checked = Not modeShowTooltips
         ' Move/copy needs the destination checkbox both enabled and checked, and only processMode
         ' 0 or 1.
-        CType(cms.Items("mvcpmedia"), ToolStripMenuItem).Enabled = getCheckEnabled(chkUseDestFolder) AndAlso chkUseDestFolder.Checked AndAlso processMode < 2
+        CType(cms.Items("mvcpmedia"), ToolStripMenuItem).Enabled = getCheckEnabled(chkUseDestFolder) AndAlso chkUseDestFolder.Checked AndAlso processMode <= processModes.fileCopy
         ' Equivalent to operMode being "v" or "i", or auto mode on.
         CType(cms.Items("class3D"), ToolStripMenuItem).Enabled =
             Not (operMode <> "v" AndAlso operMode <> "i") OrElse autoModeState

@@ -396,7 +396,7 @@ Partial Friend Class Form1
             If eventSender Is cmdBtn4 AndAlso nameTest = "*" Then
                 filesIncremPrefix += 1
                 nameTag = filesIncremPrefix.ToString("00")
-                FileProcess(nameTag, 2, True)
+                FileProcess(nameTag, processModes.filePrefix, True)
             Else
                 ' Ampersands are removed and spaces trimmed before the word is used.
                 nameTest = Trim(Replace(nameTest, "&", ""))
