@@ -268,17 +268,17 @@ Partial Class Form1
                     Select Case e.KeyCode
                         Case Keys.Left
                             e.SuppressKeyPress = True
-                            togglePlayFlow(4, False)
+                            togglePlayFlow(playFlow.nPrev, False)
                         Case Keys.Right
                             e.SuppressKeyPress = True
-                            togglePlayFlow(1, False)
+                            togglePlayFlow(playFlow.nNext, False)
                         Case Keys.Home
                             e.SuppressKeyPress = True
                             ' Shift+Home resets both play counters to 1 before the play flow is
                             ' restarted.
                             playInFolder = 1
                             playByFolder = 1
-                            togglePlayFlow(0, False)
+                            togglePlayFlow(playFlow.autoPlayFirst, False)
                         Case Keys.Up, Keys.Down
                             e.SuppressKeyPress = True
                             Select Case e.KeyCode

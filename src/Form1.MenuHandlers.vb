@@ -85,7 +85,7 @@ Partial Class Form1
                 ' Checkmark is read back from the state after the toggle, not flipped locally.
                 clickItem.Checked = previewMode
             Case "flow"
-                togglePlayFlow(1, False)
+                togglePlayFlow(playFlow.nNext, False)
                 playFlowCheckedState(cms)
             Case "sshow"
                 toggleSlideShow(True)

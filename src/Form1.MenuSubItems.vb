@@ -42,13 +42,13 @@ Partial Friend Class Form1
                 toggleMiniModeHideBorder()
 
             Case "fold"
-                togglePlayFlow(0, True)
+                togglePlayFlow(ePlayFlow.allInFolder, True)
 
             Case "allfold"
-                togglePlayFlow(1, True)
+                togglePlayFlow(ePlayFlow.allByFolder, True)
 
             Case "xfiles"
-                togglePlayFlow(2, True)
+                togglePlayFlow(ePlayFlow.nInFolder, True)
                 ' Only the player or the image menu carries the flow items, so the checked state
                 ' is refreshed in whichever of the two is open.
                 If cmdsPlayer.Visible Then
@@ -58,7 +58,7 @@ Partial Friend Class Form1
                 End If
 
             Case "xfilesby"
-                togglePlayFlow(3, True)
+                togglePlayFlow(ePlayFlow.nByFolder, True)
                 If cmdsPlayer.Visible Then
                     playFlowCheckedState(cmdsPlayer)
                 ElseIf cmdsImage.Visible Then
@@ -66,7 +66,7 @@ Partial Friend Class Form1
                 End If
 
             Case "suffby"
-                togglePlayFlow(4, True)
+                togglePlayFlow(ePlayFlow.nByFolderFromFolderName, True)
 
             Case "shuffiles"
                 toggleFilesShuffle()
@@ -304,9 +304,9 @@ Partial Friend Class Form1
 
                 Select Case cmdsItem.Name
                     Case "flowxfiles"
-                        togglePlayFlow(2, True)
+                        togglePlayFlow(ePlayFlow.nInFolder, True)
                     Case "flowxfilesby"
-                        togglePlayFlow(3, True)
+                        togglePlayFlow(ePlayFlow.nByFolder, True)
                     Case "treedepth"
                         If Not modeTopFoldersOnly Then toggleTopfoldersOnly()
 
