@@ -361,9 +361,9 @@ Partial Friend Class Form1
 			For i As Integer = 0 To factor
 				subfoldsTooltip &= pDSc & GetName(ffffList.Item(i)) & vbNewLine
 			Next i
-			If ffffList.Count = 5 Then
+			If ffffList.Count = foldersInTooltip Then
 				subfoldsTooltip &= pDSc & GetName(ffffList(ffffList.Count - 2)) & vbNewLine
-			ElseIf ffffList.Count > 5 Then
+			ElseIf ffffList.Count > foldersInTooltip Then
 				subfoldsTooltip &= "\ ... (" & ffffList.Count & ")" & vbNewLine
 			End If
 			subfoldsTooltip &= pDSc & GetName(ffffList(ffffList.Count - 1)) & vbNewLine
@@ -624,9 +624,9 @@ Partial Friend Class Form1
 	Private Sub formatSelBtnText(ByRef btnCmds As Button, ByRef storedText As String)
 		' Example: "Soundtracks" (11 characters) shows as "Soundtra..", with the full text in the
 		' tooltip and Tag. A non-empty Tag therefore means the text was cut.
-		Dim maxLenShow As Integer = 9
+		Dim maxLenShow As Integer = maxCharOnButtons
 		If Len(storedText) > maxLenShow Then
-			btnCmds.Text = Strings.Left(storedText, maxLenShow - 1) & ".."
+			btnCmds.Text = Strings.Left(storedText, charsToShowWhenBigger) & ".."
 			ToolTip1.SetToolTip(btnCmds, storedText)
 			btnCmds.Tag = storedText
 		Else

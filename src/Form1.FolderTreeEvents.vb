@@ -477,7 +477,7 @@ Partial Friend Class Form1
             ' Near the top edge, WM_VSCROLL with wParam 0 (SB_LINEUP) scrolls one line up so
             ' higher nodes can be reached while dragging.
             If p.Y < 10 Then
-                SendMessage(foldersTree.Handle, WM_VSCROLL, New IntPtr(0), IntPtr.Zero)
+                SendMessage(foldersTree.Handle, WM_VSCROLL, New IntPtr(SB_LINEUP), IntPtr.Zero)
             End If
 
         End If

@@ -144,7 +144,7 @@ Partial Friend Class Form1
                                 ' scanning in reverse. It is ignored in other states such as
                                 ' stopped.
                                 Case WMPLib.WMPPlayState.wmppsPlaying, WMPLib.WMPPlayState.wmppsPaused, WMPLib.WMPPlayState.wmppsBuffering, WMPLib.WMPPlayState.wmppsScanReverse
-                                    WindowsMediaPlayer1.Ctlcontrols.currentPosition = WindowsMediaPlayer1.Ctlcontrols.currentPosition - 5
+                                    WindowsMediaPlayer1.Ctlcontrols.currentPosition = WindowsMediaPlayer1.Ctlcontrols.currentPosition - playStepSecs
                             End Select
                             e.SuppressKeyPress = True
                         End If
@@ -157,7 +157,7 @@ Partial Friend Class Form1
                                 ' Forward mirrors the rewind rule, but it accepts ScanForward
                                 ' instead of ScanReverse.
                                 Case WMPLib.WMPPlayState.wmppsPlaying, WMPLib.WMPPlayState.wmppsPaused, WMPLib.WMPPlayState.wmppsBuffering, WMPLib.WMPPlayState.wmppsScanForward
-                                    WindowsMediaPlayer1.Ctlcontrols.currentPosition = WindowsMediaPlayer1.Ctlcontrols.currentPosition + 5
+                                    WindowsMediaPlayer1.Ctlcontrols.currentPosition = WindowsMediaPlayer1.Ctlcontrols.currentPosition + playStepSecs
                             End Select
                             e.SuppressKeyPress = True
                         End If
@@ -815,8 +815,8 @@ Partial Friend Class Form1
                                 ' The rate rises in steps of 0.1 up to 5 and falls to no less than
                                 ' 0.1. If the player reports Rate as unavailable, playRate goes
                                 ' back to 1 so the label matches the player.
-                                playRate += 0.1
-                                If playRate > 5 Then playRate = 5
+                                playRate += stepPlayRate
+                                If playRate > maxPlayRate Then playRate = maxPlayRate
                                 If WindowsMediaPlayer1.settings.isAvailable("Rate") Then
                                     WindowsMediaPlayer1.settings.rate = playRate
                                 Else
@@ -827,7 +827,7 @@ Partial Friend Class Form1
                             End If
                         Case "i"
                             If isAvailableKey AndAlso slideShow Then
-                                slideShowTime += 0.5
+                                slideShowTime += stepSlideShowTime
                                 If slideShowTime > maxslideShowTime Then slideShowTime = maxslideShowTime
                                 ' The timer interval is in milliseconds, so 2.5 s becomes 2500.
                                 ' The range of 0.5 s up to maxslideShowTime keeps the interval at
@@ -842,8 +842,8 @@ Partial Friend Class Form1
                     Select Case operMode
                         Case "m", "v"
                             If isAvailableKey Then
-                                playRate -= 0.1
-                                If playRate < 0.1 Then playRate = 0.1
+                                playRate -= stepPlayRate
+                                If playRate < minPlayRate Then playRate = minPlayRate
                                 If WindowsMediaPlayer1.settings.isAvailable("Rate") Then
                                     WindowsMediaPlayer1.settings.rate = playRate
                                 Else
@@ -854,8 +854,8 @@ Partial Friend Class Form1
                             End If
                         Case "i"
                             If isAvailableKey AndAlso slideShow Then
-                                slideShowTime -= 0.5
-                                If slideShowTime < 0.5 Then slideShowTime = 0.5
+                                slideShowTime -= stepSlideShowTime
+                                If slideShowTime < minslideShowTime Then slideShowTime = minslideShowTime
                                 slideShowTimer.Interval = slideShowTime * 1000
                                 updateListFrame()
                                 refreshMediaLabels(True)
@@ -1007,19 +1007,19 @@ Partial Friend Class Form1
                     Case Keys.Right
                         ' Panning has no bounds. Each press moves 20 horizontally or 10
                         ' vertically, and the sign runs opposite to the arrow.
-                        curImgOffsetX -= 20
+                        curImgOffsetX -= stepImgOffsetX
                         refreshDisplay()
                         e.SuppressKeyPress = True
                     Case Keys.Left
-                        curImgOffsetX += 20
+                        curImgOffsetX += stepImgOffsetX
                         refreshDisplay()
                         e.SuppressKeyPress = True
                     Case Keys.Down
-                        curImgOffsetY -= 10
+                        curImgOffsetY -= stepImgOffsetY
                         refreshDisplay()
                         e.SuppressKeyPress = True
                     Case Keys.Up
-                        curImgOffsetY += 10
+                        curImgOffsetY += stepImgOffsetY
                         refreshDisplay()
                         e.SuppressKeyPress = True
                     Case Keys.Home
@@ -1031,14 +1031,14 @@ Partial Friend Class Form1
                         ' Zoom moves in rounded steps of 0.1 and never goes below 0.1. Alt+L goes
                         ' back to 1 and clears onNoZoomDelay.
                         If curZoom > 0.1 Then
-                            curZoom -= 0.1
+                            curZoom -= stepZoom
                             curZoom = Math.Round(curZoom, 1)
                         End If
                         refreshDisplay()
                         e.SuppressKeyPress = True
                     Case Keys.K
                         If curZoom < maxZoom Then
-                            curZoom += 0.1
+                            curZoom += stepZoom
                             curZoom = Math.Round(curZoom, 1)
                         End If
                         refreshDisplay()
@@ -1061,23 +1061,23 @@ Partial Friend Class Form1
                             ' drifting, for example 1.0 - 0.1 stays exactly 0.9. Alt+G sets both
                             ' back to 1.
                             If curContrast > 0.1 Then
-                                curContrast -= 0.1
+                                curContrast -= stepContrast
                                 curContrast = Math.Round(curContrast, 1)
                             End If
                             displayFullScreenImage(False)
                             refreshMediaLabels(True)
                             e.SuppressKeyPress = True
                         Case Keys.J
-                            If curContrast < 3 Then
-                                curContrast += 0.1
+                            If curContrast < maxContrast Then
+                                curContrast += stepContrast
                                 curContrast = Math.Round(curContrast, 1)
                             End If
                             displayFullScreenImage(False)
                             refreshMediaLabels(True)
                             e.SuppressKeyPress = True
                         Case Keys.H
-                            If curGamma < 3 Then
-                                curGamma += 0.1
+                            If curGamma < maxGamma Then
+                                curGamma += stepGamma
                                 curGamma = Math.Round(curGamma, 1)
                             End If
                             displayFullScreenImage(False)
@@ -1085,7 +1085,7 @@ Partial Friend Class Form1
                             e.SuppressKeyPress = True
                         Case Keys.B
                             If curGamma > 0.1 Then
-                                curGamma -= 0.1
+                                curGamma -= stepGamma
                                 curGamma = Math.Round(curGamma, 1)
                             End If
                             displayFullScreenImage(False)
@@ -1106,12 +1106,12 @@ Partial Friend Class Form1
                                 ' Parallax moves in steps of 3 between minXParallax and
                                 ' maxXParallax, and minus sets it back to 0. It only applies with
                                 ' modeOnlyMedia3D and mode3DImage.
-                                If curXParallax < maxXParallax Then curXParallax += 3
+                                If curXParallax < maxXParallax Then curXParallax += stepXParallax
                                 displayFullScreenImage(False)
                                 refreshMediaLabels(True)
                                 e.SuppressKeyPress = True
                             Case Keys.Oemcomma
-                                If curXParallax > minXParallax Then curXParallax -= 3
+                                If curXParallax > minXParallax Then curXParallax -= stepXParallax
                                 displayFullScreenImage(False)
                                 refreshMediaLabels(True)
                                 e.SuppressKeyPress = True
@@ -1204,7 +1204,7 @@ Partial Friend Class Form1
                                 Case WMPLib.WMPPlayState.wmppsPlaying, WMPLib.WMPPlayState.wmppsPaused, WMPLib.WMPPlayState.wmppsBuffering, WMPLib.WMPPlayState.wmppsScanReverse
                                     ' This is the fine version of B and N, moving 1 s instead of 5
                                     ' s. It follows the same focus and play-state rules.
-                                    WindowsMediaPlayer1.Ctlcontrols.currentPosition = WindowsMediaPlayer1.Ctlcontrols.currentPosition - 1
+                                    WindowsMediaPlayer1.Ctlcontrols.currentPosition = WindowsMediaPlayer1.Ctlcontrols.currentPosition - playStepSecsFine
                             End Select
                             e.SuppressKeyPress = True
                         End If
@@ -1215,7 +1215,7 @@ Partial Friend Class Form1
                             state = WindowsMediaPlayer1.playState
                             Select Case state
                                 Case WMPLib.WMPPlayState.wmppsPlaying, WMPLib.WMPPlayState.wmppsPaused, WMPLib.WMPPlayState.wmppsBuffering, WMPLib.WMPPlayState.wmppsScanForward
-                                    WindowsMediaPlayer1.Ctlcontrols.currentPosition = WindowsMediaPlayer1.Ctlcontrols.currentPosition + 1
+                                    WindowsMediaPlayer1.Ctlcontrols.currentPosition = WindowsMediaPlayer1.Ctlcontrols.currentPosition + playStepSecsFine
                             End Select
                             e.SuppressKeyPress = True
                         End If

@@ -261,7 +261,7 @@ Partial Friend Class Form1
         cmdUndo.BackgroundImageLayout = ImageLayout.Center
         cmdUndo.Text = ""
 
-        sizeOfUndoStack = 32
+        sizeOfUndoStack = initialUndoStackSize
         ' ReDim takes an upper bound, so this gives 33 slots, 0 to 32. A pointer of -1 means the
         ' stack is empty.
         ReDim undoStack(sizeOfUndoStack)
@@ -668,7 +668,7 @@ Partial Friend Class Form1
 
         checkMediaEndedTimer.Interval = checkMediaEndedDelay
         updateMediaCurTimeTimer.Interval = updateMediaCurTimeDelay
-        commandsToCtrlsTimer.Interval = 50
+        commandsToCtrlsTimer.Interval = commandsToCtrlsDelay
 
         '***************************************************
         slideShowTimer.Interval = slideShowTime * 1000  ' interval in milliseconds

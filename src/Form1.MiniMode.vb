@@ -823,7 +823,7 @@ Partial Friend Class Form1
         End If
 
         If modeOrgNames Then
-            frmOrgMedia.Location = New Point(Me.Location.X + X_OriginOffsetToolsForms, Me.Location.Y + 10)
+            frmOrgMedia.Location = New Point(Me.Location.X + X_OriginOffsetToolsForms, Me.Location.Y + Y_OriginOffsetToolsForms)
             frmOrgMedia.Show()
         Else
             frmOrgMedia.Hide()
@@ -840,7 +840,7 @@ Partial Friend Class Form1
         End If
 
         If modeFindDups Then
-            frmFindDups.Location = New Point(Me.Location.X + X_OriginOffsetToolsForms, Me.Location.Y + 10)
+            frmFindDups.Location = New Point(Me.Location.X + X_OriginOffsetToolsForms, Me.Location.Y + Y_OriginOffsetToolsForms)
             frmFindDups.Show()
         Else
             frmFindDups.Hide()
