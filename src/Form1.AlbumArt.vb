@@ -473,7 +473,7 @@ Partial Friend Class Form1
     Private Function getFolderContext() As String
         getFolderContext = ""
         If shuffleFolders Then
-            getFolderContext &= (ativeFolderShuffle + 1) & " X " & foldersListCount
+            getFolderContext &= (activeFolderShuffle + 1) & " X " & foldersListCount
         Else
             getFolderContext &= (activeFolder + 1) & " : " & foldersListCount
         End If
@@ -645,7 +645,7 @@ Partial Friend Class Form1
             If selectedFile <> "" Then
                 selectedIndex = findOnFileList(selectedFile)
                 If selectedIndex > -1 Then
-                    Dim permitUseFile As Boolean
+                    Dim skipFile As Boolean
                     ' Starting at the requested file and wrapping with Mod, each file is passed
                     ' over while any undo entry for its full path has an action other than rename
                     ' or copy. The first file with no such entry is picked. For example,
@@ -653,22 +653,22 @@ Partial Friend Class Form1
                     For counter = 0 To File1.Items.Count - 1
                         curIndex = (selectedIndex + counter) Mod File1.Items.Count
                         curSelectedFile = File1.Items(curIndex)
-                        permitUseFile = False
+                        skipFile = False
                         For i = undoStackPointer To 0 Step -1
                             If undoStack(i).filename1 = folderInPath.TrimEnd(pDSc) & pDSc & curSelectedFile Then
                                 If undoStack(i).actionType <> eActionType.renameAction AndAlso undoStack(i).actionType <> eActionType.copyAction Then
-                                    permitUseFile = True
+                                    skipFile = True
                                     Exit For
                                 End If
                             End If
                         Next
-                        If permitUseFile = False Then
+                        If skipFile = False Then
                             Exit For
                         End If
                     Next
-                    ' If every file was passed over, permitUseFile is still True and the selection
+                    ' If every file was passed over, skipFile is still True and the selection
                     ' stays on the file findOnFileList returned.
-                    If permitUseFile = False Then
+                    If skipFile = False Then
                         selectedIndex = curIndex
                         selectedFile = curSelectedFile
                         File1.SelectedIndex = selectedIndex

@@ -22,10 +22,10 @@ Partial Class Form1
             ' differs from the current one. With one folder or fewer it accepts any draw, so it
             ' cannot spin forever.
             newFolder = Math.Floor(Rnd() * foldersListCount)
-          Loop Until newFolder <> ativeFolderShuffle OrElse foldersListCount <= 1
+          Loop Until newFolder <> activeFolderShuffle OrElse foldersListCount <= 1
           ' The argument is the difference from the current shuffle position. Example: from
           ' position 3 to folder 1 passes -2.
-          changeFolder(newFolder - ativeFolderShuffle)
+          changeFolder(newFolder - activeFolderShuffle)
 
           ' Landing on an empty folder allows up to Max(foldersListCount, 10) redraws. With 3
           ' folders that is 10 redraws, 11 draws in all. After that it stops even if the list is
@@ -57,7 +57,7 @@ Partial Class Form1
           cycleEnded = (curPlayInCycle = Math.Min(playInFolder, File1.Items.Count))
         Case ePlayFlow.allByFolder
           Dim activeF As Integer
-          activeF = If(shuffleFolders, ativeFolderShuffle, activeFolder)
+          activeF = If(shuffleFolders, activeFolderShuffle, activeFolder)
           If shuffleFiles Then
             cycleEnded = (activeF = foldersListCount - 1) AndAlso filesShuffleSelecIndex = File1.Items.Count - 1
           Else
@@ -74,7 +74,7 @@ Partial Class Form1
               byFolder = If(playByFolderFromFolderName > 0, playByFolderFromFolderName, Integer.MaxValue)
           End Select
           Dim activeF As Integer
-          activeF = If(shuffleFolders, ativeFolderShuffle, activeFolder)
+          activeF = If(shuffleFolders, activeFolderShuffle, activeFolder)
           If shuffleFiles Then
             ' A folder is done at its last file or after byFolder plays. The whole cycle ends only
             ' when that happens in the last folder.
@@ -120,10 +120,10 @@ Partial Class Form1
               End If
             Case ePlayFlow.allByFolder, ePlayFlow.nByFolder, ePlayFlow.nByFolderFromFolderName
               If shuffleFolders Then
-                changeFolder(-ativeFolderShuffle)
+                changeFolder(-activeFolderShuffle)
                 ' Empty folders are skipped. The search stops at the last folder, or while Shift
                 ' is held so the user can break the loop.
-                Do While File1.Items.Count = 0 AndAlso ativeFolderShuffle < foldersListCount - 1 AndAlso Not My.Computer.Keyboard.ShiftKeyDown
+                Do While File1.Items.Count = 0 AndAlso activeFolderShuffle < foldersListCount - 1 AndAlso Not My.Computer.Keyboard.ShiftKeyDown
                   ' List is currently empty
                   ' Try next folder
                   changeFolder(1)
@@ -194,7 +194,7 @@ Partial Class Form1
                 Do
                   changeFolder(1)
                   Dim activeF As Integer
-                  activeF = If(shuffleFolders, ativeFolderShuffle, activeFolder)
+                  activeF = If(shuffleFolders, activeFolderShuffle, activeFolder)
                   ' An empty Then branch means keep looping to the next folder. The loop leaves on
                   ' a non-empty list, at the last folder, or while Shift is held.
                   If File1.Items.Count = 0 AndAlso activeF < foldersListCount - 1 AndAlso Not My.Computer.Keyboard.ShiftKeyDown Then
@@ -211,7 +211,7 @@ Partial Class Form1
                 Do
                   changeFolder(1)
                   Dim activeF As Integer
-                  activeF = If(shuffleFolders, ativeFolderShuffle, activeFolder)
+                  activeF = If(shuffleFolders, activeFolderShuffle, activeFolder)
                   If File1.Items.Count = 0 AndAlso activeF < foldersListCount - 1 AndAlso Not My.Computer.Keyboard.ShiftKeyDown Then
                   Else
                     Exit Do
@@ -236,7 +236,7 @@ Partial Class Form1
                 If shuffleFolders Then
                   Do
                     changeFolder(1)
-                    If File1.Items.Count = 0 AndAlso ativeFolderShuffle < foldersListCount - 1 AndAlso Not My.Computer.Keyboard.ShiftKeyDown Then
+                    If File1.Items.Count = 0 AndAlso activeFolderShuffle < foldersListCount - 1 AndAlso Not My.Computer.Keyboard.ShiftKeyDown Then
                     Else
                       Exit Do
                     End If
@@ -262,7 +262,7 @@ Partial Class Form1
                 If shuffleFolders Then
                   Do
                     changeFolder(1)
-                    If File1.Items.Count = 0 AndAlso ativeFolderShuffle < foldersListCount - 1 AndAlso Not My.Computer.Keyboard.ShiftKeyDown Then
+                    If File1.Items.Count = 0 AndAlso activeFolderShuffle < foldersListCount - 1 AndAlso Not My.Computer.Keyboard.ShiftKeyDown Then
                     Else
                       Exit Do
                     End If
@@ -287,8 +287,8 @@ Partial Class Form1
           Select Case playMode
             Case ePlayFlow.allByFolder, ePlayFlow.nByFolder, ePlayFlow.nByFolderFromFolderName
               If shuffleFolders Then
-                changeFolder(-ativeFolderShuffle)
-                Do While File1.Items.Count = 0 AndAlso ativeFolderShuffle < foldersListCount - 1 AndAlso Not My.Computer.Keyboard.ShiftKeyDown
+                changeFolder(-activeFolderShuffle)
+                Do While File1.Items.Count = 0 AndAlso activeFolderShuffle < foldersListCount - 1 AndAlso Not My.Computer.Keyboard.ShiftKeyDown
                   ' List is currently empty
                   ' Try next folder
                   changeFolder(1)

@@ -255,9 +255,9 @@ Partial Friend Class Form1
 
         ' True when the new name is a different folder that already exists, so the rename becomes
         ' a merge; a case-only change such as "Foo" to "foo" compares equal and gives False.
-        Dim newNameNotExists As Boolean = oldFullname.ToLower <> newFullname.ToLower AndAlso System.IO.Directory.Exists(newFullname)
+        Dim targetExists As Boolean = oldFullname.ToLower <> newFullname.ToLower AndAlso System.IO.Directory.Exists(newFullname)
 
-        If newNameNotExists Then
+        If targetExists Then
             Dim msgTitle As String = ttUcRenameFolder & " "
             Dim Bdy As String = ttUcConfirmMergeFolder & " : " & vbNewLine & vbNewLine & ">  " & System.IO.Path.GetFileName(oldFullname) & " " & vbNewLine & System.IO.Path.GetDirectoryName(oldFullname) & vbNewLine & vbNewLine & ttLcWithExistFolder & " : " & vbNewLine & vbNewLine & ">  " & System.IO.Path.GetFileName(newFullname) & " " & vbNewLine & System.IO.Path.GetDirectoryName(newFullname)
             Dim res As MsgBoxResult = MsgBox(Bdy, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, mainFormCaption & "- " & msgTitle)
@@ -284,7 +284,7 @@ Partial Friend Class Form1
 
                 ' A merge goes through MoveDirectory, which moves the contents into the existing
                 ' folder; a plain rename uses the retrying helper below.
-                If newNameNotExists Then
+                If targetExists Then
                     Microsoft.VisualBasic.FileIO.FileSystem.MoveDirectory(oldFullname, newFullname, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
                 Else
                     Dim ok As Boolean = False

@@ -82,7 +82,7 @@ Partial Friend Class Form1
         If shuffleFolders Then
             ' for shuffled folders has to be initialized at 0 to start from the first position
             ' of the shfuffled order array (that fortunately will start from InFolder)
-            ativeFolderShuffle = 0
+            activeFolderShuffle = 0
         Else
             ' for the normal order folders listt, it can start from the InFolder position
             activeFolder = 0
@@ -254,12 +254,12 @@ Partial Friend Class Form1
         If shuffleFolders Then
             ' in case of shuffle, the first checked is the current 
             foldersShuffle = getOrder(foldersList.Count, activeFolder)
-            ativeFolderShuffle = 0
+            activeFolderShuffle = 0
         Else
             foldersShuffle = Nothing
             ' -1 marks "no shuffle order". updateReadFolderFrame and updateReadFolderButtons use
             ' activeFolder instead.
-            ativeFolderShuffle = -1
+            activeFolderShuffle = -1
         End If
 
         Dim selFolderSel As String
@@ -381,13 +381,13 @@ Partial Friend Class Form1
 
         ' prepare the next folder to be chosen
         If shuffleFolders Then
-            ativeFolderShuffle += folderStep
-            If ativeFolderShuffle > foldersListCount - 1 Then
-                ativeFolderShuffle = foldersListCount - 1
-            ElseIf ativeFolderShuffle < 0 Then
-                ativeFolderShuffle = 0
+            activeFolderShuffle += folderStep
+            If activeFolderShuffle > foldersListCount - 1 Then
+                activeFolderShuffle = foldersListCount - 1
+            ElseIf activeFolderShuffle < 0 Then
+                activeFolderShuffle = 0
             End If
-            activeFolder = foldersShuffle(ativeFolderShuffle)
+            activeFolder = foldersShuffle(activeFolderShuffle)
         Else
             ' for the normal order folders listt, it can start from the InFolder position
             activeFolder += folderStep
@@ -547,7 +547,7 @@ Partial Friend Class Form1
         ' update the caption
         Dim caption As String = readFolderFrameCaption & "  -   " & ttUcNowInFolder & " "
         If shuffleFolders Then
-            caption &= CStr(ativeFolderShuffle + 1)
+            caption &= CStr(activeFolderShuffle + 1)
         Else
             caption &= CStr(activeFolder + 1)
         End If
@@ -588,7 +588,7 @@ Partial Friend Class Form1
         'update the status of the previous/next file row
         Dim curfolder As Integer
         If shuffleFolders Then
-            curfolder = ativeFolderShuffle
+            curfolder = activeFolderShuffle
             cmdPrevFold.Text = "X<"
             cmdNextFold.Text = ">X"
         Else

@@ -96,16 +96,16 @@ Partial Class Form1
             Try
                 Select Case msg.Msg
                     Case WM_APPCOMMAND
-                        ' The high word of LParam carries the device and key bits. Example: a high
-                        ' word of &H8001 sets the &H8000 bit, so ignore is True, and gives dwKeys
-                        ' = 1, which calls changeFolder(-1).
-                        Dim cmd As Integer = CInt(msg.LParam.ToInt64() And &HFFFF)
-                        Dim uDevice As Integer = CInt((msg.LParam.ToInt64() >> 16) And &HFFFF)
-                        Dim dwKeys As Integer = uDevice And &HFFF
-                        Dim ignore As Boolean = (uDevice And &H8000) = &H8000
+                        ' The high word of LParam carries the device and command bits. Example: a
+                        ' high word of &H8001 sets the &H8000 bit, so isMouseCommand is True, and gives
+                        ' appCommand = 1, which calls changeFolder(-1).
+                        Dim keyState As Integer = CInt(msg.LParam.ToInt64() And &HFFFF)
+                        Dim commandWord As Integer = CInt((msg.LParam.ToInt64() >> 16) And &HFFFF)
+                        Dim appCommand As Integer = commandWord And &HFFF
+                        Dim isMouseCommand As Boolean = (commandWord And &H8000) = &H8000
 
-                        If ignore Then
-                            Select Case CStr(dwKeys)
+                        If isMouseCommand Then
+                            Select Case CStr(appCommand)
                                 Case "1"   'BROWSER_BACKWARD
                                     changeFolder(-1)
                                 Case "2"   'BROWSER_FORWARD
@@ -113,7 +113,7 @@ Partial Class Form1
                             End Select
 
                         Else
-                            Select Case CStr(dwKeys)
+                            Select Case CStr(appCommand)
                                 Case "51"  '(SpecialType7)
                                     toggleMode3D()
                                 Case "52"  '(SpecialType8)
@@ -123,7 +123,7 @@ Partial Class Form1
                             ' In selector mode the coloured remote keys press the output buttons.
                             ' Otherwise the same codes drive the player or full screen instead.
                             If useRemCtrlAsSelector Then
-                                Select Case CStr(dwKeys)
+                                Select Case CStr(appCommand)
                                     Case "50"   '(Remote Media center Blue)
                                         cmdBtn1.Focus()
                                         cmdBtn_Click(cmdBtn1, Nothing)
@@ -146,7 +146,7 @@ Partial Class Form1
                                 'treat as a key because we don't know if a key has this command as Shortcut command
                                 'so it's the only possibility
                                 'just relay to same procedure as a key.
-                                Select Case CStr(dwKeys)
+                                Select Case CStr(appCommand)
                                     Case "1" '(Remote Media center Red)
                                         fullScreen(False)
                                 End Select
@@ -154,7 +154,7 @@ Partial Class Form1
                                 'If we don't use Always Keys to control Media Player
                                 'we can do with MediaEvents of WMP by sending in any mode
                                 If (operMode = "m") OrElse (operMode = "v") Then
-                                    Select Case CStr(dwKeys)
+                                    Select Case CStr(appCommand)
                                         Case "46"  '(Remote Media center Yellow)
                                             WindowsMediaPlayer1.Ctlcontrols.play()
                                         Case "47"
@@ -174,15 +174,15 @@ Partial Class Form1
                 Select Case msg.Msg And &HFFF0
                     Case WM_AppComm_User
 
-                        Dim sngWPRM As Int32 = CInt(msg.LParam.ToInt64() And &HFFFF)
-                        Dim sngLPRM As Int32 = CInt((msg.LParam.ToInt64() >> 16) And &HFFFF)
+                        Dim lParamLow As Int32 = CInt(msg.LParam.ToInt64() And &HFFFF)
+                        Dim lParamHigh As Int32 = CInt((msg.LParam.ToInt64() >> 16) And &HFFFF)
                         Dim intVirtKey As Int32
                         ' Both bits &H100 and &H200 must be set. One of them alone does not count.
-                        Dim flagEnable As Boolean = (sngLPRM And &H300) = &H300
+                        Dim flagEnable As Boolean = (lParamHigh And &H300) = &H300
 
-                        'sngLPRM>>16 means the scancode of the key (don't need)
+                        'lParamHigh>>16 means the scancode of the key (don't need)
 
-                        intVirtKey = sngWPRM And &HFFF
+                        intVirtKey = lParamLow And &HFFF
 
                         ' Example: a low word of &H0209 gives intVirtKey = 521, which returns
                         ' focus to the list.

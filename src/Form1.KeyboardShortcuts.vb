@@ -700,7 +700,7 @@ Partial Friend Class Form1
                     If isAvailableKey Then
 #Disable Warning BC42016
                         If shuffleFolders Then
-                            changeFolder(-ativeFolderShuffle)
+                            changeFolder(-activeFolderShuffle)
                         Else
                             changeFolder(-activeFolder)
                         End If
@@ -709,12 +709,12 @@ Partial Friend Class Form1
                     End If
                 ' The offset to the last folder is count - 1 - current. Example: with 40 folders
                 ' at index 12 it passes 27 and lands on 39. In shuffle mode the position in the
-                ' shuffled order, ativeFolderShuffle, is used instead of activeFolder.
+                ' shuffled order, activeFolderShuffle, is used instead of activeFolder.
                 Case Keys.End
                     If isAvailableKey Then
 #Disable Warning BC42016
                         If shuffleFolders Then
-                            changeFolder(foldersListCount - 1 - ativeFolderShuffle)
+                            changeFolder(foldersListCount - 1 - activeFolderShuffle)
                         Else
                             changeFolder(foldersListCount - 1 - activeFolder)
                         End If
@@ -760,7 +760,7 @@ Partial Friend Class Form1
                     If isAvailableKey Then
 #Disable Warning BC42016
                         If shuffleFolders Then
-                            changeFolder(-ativeFolderShuffle)
+                            changeFolder(-activeFolderShuffle)
                         Else
                             changeFolder(-activeFolder)
                         End If
@@ -771,7 +771,7 @@ Partial Friend Class Form1
                     If isAvailableKey Then
 #Disable Warning BC42016
                         If shuffleFolders Then
-                            changeFolder(foldersListCount - 1 - ativeFolderShuffle)
+                            changeFolder(foldersListCount - 1 - activeFolderShuffle)
                         Else
                             changeFolder(foldersListCount - 1 - activeFolder)
                         End If

@@ -13,7 +13,7 @@ Partial Friend Class Form1
 #Region "Mainline Code"
 
 	Private Sub txtNowPlaying_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtNowPlaying.TextChanged
-		Dim myEncodeFlag As Boolean
+		Dim applyPreviewStart As Boolean
 		Dim tmpType As String
 		Dim linkPageFileName As String
 		Dim tstr1 As String = ""
@@ -83,7 +83,7 @@ Partial Friend Class Form1
 							WindowsMediaPlayer1.URL = linkPageFileName
 							WindowsMediaPlayer1.currentPlaylist.name = " "
 
-							myEncodeFlag = True
+							applyPreviewStart = True
 							' Resuming is one-shot: the flag is cleared even when the file
 							' differs. The saved position is used only for the same file
 							' (case-insensitive) in the same mode.
@@ -91,13 +91,13 @@ Partial Friend Class Form1
 								useMediaLastPos = False
 								If LCase(savedSelectedFile) = LCase(selectedFile) AndAlso savedOperMode = operMode Then
 									WindowsMediaPlayer1.Ctlcontrols.currentPosition = SettingsFrm.selMediaLastPos
-									myEncodeFlag = False
+									applyPreviewStart = False
 								End If
 							End If
 
 							' The preview start offset applies only when no saved position was
 							' restored.
-							If previewMode AndAlso myEncodeFlag Then
+							If previewMode AndAlso applyPreviewStart Then
 								WindowsMediaPlayer1.Ctlcontrols.currentPosition = startSec
 							End If
 
@@ -130,11 +130,11 @@ Partial Friend Class Form1
 						' FileShare.ReadWrite lets other programs keep the file open. Copying it
 						' into memory means the file handle is released, while the memory stream
 						' stays as the image source.
-						Dim IStream As New FileStream(linkPageFileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+						Dim linkFileStream As New FileStream(linkPageFileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
 						mstr = New MemoryStream()
-						IStream.CopyTo(mstr)
-						IStream.Close()
-						IStream.Dispose()
+						linkFileStream.CopyTo(mstr)
+						linkFileStream.Close()
+						linkFileStream.Dispose()
 						mstr.Position = 0
 
 						isMPOimage = LCase(Path.GetExtension(linkPageFileName)) = ".mpo"

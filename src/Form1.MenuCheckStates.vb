@@ -114,9 +114,9 @@ Partial Class Form1
         DirectCast(curMenu.Items("prev"), ToolStripMenuItem).Enabled = hasPrevFile
         DirectCast(curMenu.Items("next"), ToolStripMenuItem).Enabled = hasNextFile
 
-        Dim hasPrevFolder As Boolean = If(shuffleFolders, (ativeFolderShuffle > 0), (activeFolder > 0))
+        Dim hasPrevFolder As Boolean = If(shuffleFolders, (activeFolderShuffle > 0), (activeFolder > 0))
         ' When foldersListCount is 0, both folder buttons are disabled for any index of 0 or more.
-        Dim hasNextFolder As Boolean = If(shuffleFolders, (ativeFolderShuffle < foldersListCount - 1), (activeFolder < foldersListCount - 1))
+        Dim hasNextFolder As Boolean = If(shuffleFolders, (activeFolderShuffle < foldersListCount - 1), (activeFolder < foldersListCount - 1))
         DirectCast(curMenu.Items("prevFold"), ToolStripMenuItem).Enabled = hasPrevFolder
         DirectCast(curMenu.Items("nextFold"), ToolStripMenuItem).Enabled = hasNextFolder
 

@@ -160,7 +160,7 @@ Partial Class Form1
     ''' <summary>
     ''' Syncs the tree checkmark each time the source-folder menu opens.
     ''' </summary>
-    Private Sub cmdsPathvOut_Opening(sender As Object, e As CancelEventArgs) Handles cmdsPathIn.Opening
+    Private Sub cmdsPathIn_Opening(sender As Object, e As CancelEventArgs) Handles cmdsPathIn.Opening
         topFoldersCheckedState(cmdsPathIn)
     End Sub
 

@@ -493,8 +493,8 @@ Partial Friend Class Form1
             ' empty, but never when it is the input or output root. Errors on delete are ignored.
             If Not doDoWork Then
                 Dim fileFolderCheck As String = Path.GetDirectoryName(sActionDone.filename2)
-                Dim folderOK As Boolean = (fileFolderCheck.ToLower() = folderInPath.ToLower() OrElse fileFolderCheck.ToLower() = folderOutPath.ToLower())
-                If Not folderOK AndAlso filesOnFolderCount(fileFolderCheck) < 1 Then
+                Dim isInOrOutFolder As Boolean = (fileFolderCheck.ToLower() = folderInPath.ToLower() OrElse fileFolderCheck.ToLower() = folderOutPath.ToLower())
+                If Not isInOrOutFolder AndAlso filesOnFolderCount(fileFolderCheck) < 1 Then
                     Try
                         Directory.Delete(fileFolderCheck)
                     Catch
@@ -591,8 +591,8 @@ Partial Friend Class Form1
             ' input or output root. Paths are compared lowercased; the folder keeps its own case.
             Case eFileProcAction.peNameCropping
                 Dim fileFolderCheck As String = Path.GetDirectoryName(iParsProc.fromFullName)
-                Dim folderOK As Boolean = (fileFolderCheck.ToLower() = folderInPath.ToLower() OrElse fileFolderCheck.ToLower() = folderOutPath.ToLower())
-                If Not folderOK Then
+                Dim isInOrOutFolder As Boolean = (fileFolderCheck.ToLower() = folderInPath.ToLower() OrElse fileFolderCheck.ToLower() = folderOutPath.ToLower())
+                If Not isInOrOutFolder Then
                     If filesOnFolderCount(fileFolderCheck) < 1 Then
                         Try
                             Directory.Delete(fileFolderCheck)

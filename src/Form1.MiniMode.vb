@@ -214,8 +214,8 @@ Partial Friend Class Form1
         rightListWidth += stepListWidth
         ' The cap is two thirds of the form width, not half. Example: Width 1200 gives a list of
         ' at most 800.
-        Dim half As Integer = (Width * 2) \ 3
-        If rightListWidth > half Then rightListWidth = half
+        Dim maxListWidth As Integer = (Width * 2) \ 3
+        If rightListWidth > maxListWidth Then rightListWidth = maxListWidth
         updateListPlayersWidth()
 
     End Sub

@@ -341,11 +341,11 @@ Partial Friend Class Form1
         ' no order. The tree window is not shown while folders are shuffled.
         If shuffleFolders Then
             foldersShuffle = getOrder(foldersListCount, activeFolder)
-            ativeFolderShuffle = 0
+            activeFolderShuffle = 0
             If modeFolderTree Then toggleFolderTree(False)
         Else
             foldersShuffle = Nothing
-            ativeFolderShuffle = -1
+            activeFolderShuffle = -1
         End If
         refreshShuffleState()
     End Sub

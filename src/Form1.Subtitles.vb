@@ -128,7 +128,7 @@ Partial Friend Class Form1
     End Sub
 
     Private Sub processSubtitlesTimeOffset()
-        Dim msg, offset, where, cap, newSrtPath As String
+        Dim msg, offset, where, cap, appliedOffset As String
         Dim answer As MsgBoxResult
         Dim curSubtiFName As String
         Dim toShift As Boolean
@@ -168,13 +168,13 @@ Partial Friend Class Form1
 
 
         curSubtiFName = folderInPath.TrimEnd(pDSc) + pDSc + txtNowPlaying.Text
-        newSrtPath = applySrtTimeOffset(curSubtiFName, folderOutPath, offset)
+        appliedOffset = applySrtTimeOffset(curSubtiFName, folderOutPath, offset)
 
         File1.Refresh()
         File1.SelectedIndex = selectedIndex
 
-        If newSrtPath <> "" Then
-            msg = ttUcCreatedSubtiWithTimeOffset + " :  " + newSrtPath + " s"
+        If appliedOffset <> "" Then
+            msg = ttUcCreatedSubtiWithTimeOffset + " :  " + appliedOffset + " s"
             cap = mainFormCaption + "- " + ttUcAdjustSubtiTime + " "
             MsgBox(msg, vbInformation, cap)
         End If

@@ -542,7 +542,7 @@ Partial Friend Class Form1
     Private filesShuffle() As Integer
     Private filesShuffleSelecIndex As Integer
     Private foldersShuffle() As Integer
-    Private ativeFolderShuffle As Integer
+    Private activeFolderShuffle As Integer
 
 #End Region
 #Region " Album Art Variables Area "
