@@ -6,7 +6,6 @@ Imports WMPLib
 Imports System.Threading.Thread, System.Threading.Timeout
 Imports System.Math
 Imports System.Drawing.Imaging
-Imports CBuff = System.Windows.Forms.Clipboard
 Imports System.Runtime.InteropServices.Marshal
 
 

@@ -11,16 +11,16 @@ Partial Friend Class Form1
 
         If s = "" Then Exit Sub
 
-        Dim wholeName As Boolean
+        Dim matchAtStart As Boolean
 
         ' A leading "*" matches the text anywhere in the name; without it the name must start with
         ' the text. "*" alone leaves an empty search, which InStr finds at position 1 in every
         ' name.
         If s.Substring(0, 1) = "*" Then
-            wholeName = False
+            matchAtStart = False
             s = s.Substring(1)
         Else
-            wholeName = True
+            matchAtStart = True
         End If
 
         Dim found As Boolean = False
@@ -38,7 +38,7 @@ Partial Friend Class Form1
             'verifica se o texto procurado existe em algum ponto do nome
             Dim find As Integer = InStr(list.Items(i).Text.ToLower, s)
             If find > 0 Then
-                If wholeName Then
+                If matchAtStart Then
                     If find = 1 Then
                         found = True
                         iSelect = i
@@ -59,7 +59,7 @@ Partial Friend Class Form1
                 'verifica se o texto procurado existe em algum ponto do nome
                 Dim find As Integer = InStr(list.Items(i).Text.ToLower, s)
                 If find > 0 Then
-                    If wholeName Then
+                    If matchAtStart Then
                         If find = 1 Then
                             found2 = True
                             iSelect = i
@@ -89,13 +89,13 @@ Partial Friend Class Form1
 
         If s = "" Then Exit Sub
 
-        Dim wholeName As Boolean
+        Dim matchAtStart As Boolean
 
         If s.Substring(0, 1) = "*" Then
-            wholeName = False
+            matchAtStart = False
             s = s.Substring(1)
         Else
-            wholeName = True
+            matchAtStart = True
         End If
 
         list.BeginUpdate()
@@ -108,7 +108,7 @@ Partial Friend Class Form1
             'verifica se o texto procurado existe em algum ponto do nome
             Dim find As Integer = InStr(list.Items(i).Text.ToLower, s)
             If find > 0 Then
-                If wholeName Then
+                If matchAtStart Then
                     If find = 1 Then
                         list.Items(i).Selected = True
                         If startDone < 0 Then startDone = i

@@ -15,7 +15,7 @@ Partial Friend Class Form1
         Dim rxtsToChange As Dictionary(Of String, String)
         extsToChange = New Dictionary(Of String, String)
         extsToChange.Add(".jpg", ".jpe")
-        extsToChange.Add(".png", ".pns") ' pns collocated subtitle PNG image format
+        extsToChange.Add(".png", ".pns") ' pns is the stereo PNG image format
         rxtsToChange = New Dictionary(Of String, String)
         rxtsToChange.Add(".jpe", ".jpg")
         rxtsToChange.Add(".pns", ".png")
