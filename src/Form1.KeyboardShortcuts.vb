@@ -5,6 +5,20 @@ Partial Friend Class Form1
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
+    ''' Windows moves the focus with the arrow and Tab keys only while Alt and Control are up, so
+    ''' their Alt and Control combinations reach Form1_KeyDown. Mono moves it for those too.
+    ''' </summary>
+    Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
+        If (keyData And (Keys.Alt Or Keys.Control)) <> Keys.None Then
+            Select Case keyData And Keys.KeyCode
+                Case Keys.Left, Keys.Right, Keys.Up, Keys.Down, Keys.Tab
+                    Return False
+            End Select
+        End If
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
+
+    ''' <summary>
     ''' Shared KeyDown handler for this form and the frmOrgMedia, frmFindDups and frmMatchPaths
     ''' windows. The branch is picked by an exact match on e.Modifiers, so Ctrl+Shift never falls
     ''' into the Shift-only or Control-only branch. Each modifier combination has its own key table
