@@ -181,12 +181,20 @@ Partial Friend Class Form1
         End If
     End Sub
 
+    ''' <summary>
+    ''' True when path is folder or lies inside it, ignoring case. A sibling whose name only starts
+    ''' with the folder's name, such as "C:\a b" for "C:\a", is not inside it.
+    ''' </summary>
+    Private Function isSameOrInside(path As String, folder As String) As Boolean
+        Return path.ToLower = folder.ToLower OrElse path.ToLower.StartsWith(folder.ToLower.TrimEnd(pDSc) & pDSc)
+    End Function
+
     Private Sub deleteFolder()
         Dim sNode As String = CStr(foldersTree.SelectedNode.Tag)
         ' Drive roots are never deleted.
         If System.IO.Path.GetPathRoot(sNode).ToLower = sNode.ToLower Then Exit Sub
         ' The open media folder is the deleted one or lies inside it, so playback is closed first.
-        If folderInPath.ToLower = sNode.ToLower OrElse folderInPath.ToLower.StartsWith(sNode.ToLower.TrimEnd(pDSc) & pDSc) Then closeMedia()
+        If isSameOrInside(folderInPath, sNode) Then closeMedia()
         Try
             ' Cancelling a dialog throws and is swallowed, so the path boxes move to the parent
             ' only after a completed delete.
@@ -275,7 +283,7 @@ Partial Friend Class Form1
                 ' The open folder is the renamed one or lies inside it, so media is closed and the
                 ' path updated before the move; inClose lets both catch blocks put the old path
                 ' back.
-                If folderInPath.ToLower = oldFullname.ToLower OrElse folderInPath.ToLower.StartsWith(oldFullname.ToLower.TrimEnd(pDSc) & pDSc) Then
+                If isSameOrInside(folderInPath, oldFullname) Then
                     closeMedia()
                     folderInPath = newFullname & folderInPath.Substring(oldFullname.Length)
                     If activeFolder = 0 Then folderInBasePath = folderInPath
@@ -556,7 +564,7 @@ Partial Friend Class Form1
             If parsF.actionType = 0 Then 'move folder
 
                 ' This runs on a worker thread, so closeMedia is marshalled to the UI thread.
-                Dim inMoved As Boolean = folderInPath.ToLower = parsF.fromFullName.ToLower OrElse folderInPath.ToLower.StartsWith(parsF.fromFullName.ToLower.TrimEnd(pDSc) & pDSc)
+                Dim inMoved As Boolean = isSameOrInside(folderInPath, parsF.fromFullName)
                 If inMoved Then Invoke(New delegSub0par(AddressOf closeMedia))
                 Microsoft.VisualBasic.FileIO.FileSystem.MoveDirectory(parsF.fromFullName, destFullName, Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
                 If inMoved Then
