@@ -557,8 +557,6 @@ Partial Friend Class Form1
                                 Using newFileStream As New System.IO.FileStream(FileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                                     newFileStream.CopyTo(newStream)
                                     albumArtFolderPics.Add(newStream)
-                                    newFileStream.Close()
-                                    newFileStream.Dispose()
                                 End Using
                                 ArtFromImageFolder = True
 

@@ -691,7 +691,7 @@ Partial Friend Class Form1
                                 Threading.Thread.Sleep(tryMoveDelay)
                             End Try
                         Next
-                        If Not ok AndAlso lastMoveEx IsNot Nothing Then Throw lastMoveEx
+                        If Not ok Then Throw lastMoveEx
 
                     Case 1 'Copy
 

@@ -191,8 +191,6 @@ Module MediaTags
                         If buffer(0) > 64 Then tag.strEncodeType = type
                 End Select
             End If
-            inFile.Close()
-            inFile.Dispose()
         Catch
         Finally
             If inFile IsNot Nothing Then inFile.Dispose()

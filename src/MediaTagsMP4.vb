@@ -228,10 +228,9 @@ Module MediaTagsMP4
                 Case "©gen" : tag.strGenre = readData(inFileBr)
                 Case "covr" : Dim tagPic As New MediaTags.TagPicture
                     readData(inFileBr, tagPic) : If tagPic.bytPicData IsNot Nothing Then tag.lstPics.Add(tagPic)
-                ' Unknown items are skipped by their length, which keeps the loop on box
-                ' boundaries.
-                Case Else : inFileBr.BaseStream.Position += boxLen
             End Select
+            ' Every item, read or unknown, is left by its length, which keeps the loop on box
+            ' boundaries.
             inFileBr.BaseStream.Position = itemDataStart + boxLen
 
         Loop While inFileBr.BaseStream.Position < parentEnd
