@@ -93,6 +93,27 @@ Public Class SortingTests
     End Sub
 
     <Fact>
+    Public Sub ClassifyingImagesAs3DRenamesThemAndShiftRenamesThemBack()
+        Try
+            Dim dir = Path.Combine(app.Root, "sort-3d")
+            Directory.CreateDirectory(dir)
+            Using bmp As New Drawing.Bitmap(8, 8)
+                bmp.Save(Path.Combine(dir, "a.jpg"), Drawing.Imaging.ImageFormat.Jpeg)
+                bmp.Save(Path.Combine(dir, "b.png"), Drawing.Imaging.ImageFormat.Png)
+            End Using
+            app.Drop("txtPath", "dropPathIn_DragDrop", dir)
+            ' As processMediaTo3D hands it on after Yes, then after Shift+Yes (+8).
+            For Each run In {(1, "a.jpe b.pns"), (1 + 8, "a.jpg b.png")}
+                Dim procPars As New EasyMediaSelection.parsFileProc With {.actionType = run.Item1, .fromFullName = dir, .toFullName = dir}
+                app.Call0("bkwRenameMedia_DoWork", Nothing, New System.ComponentModel.DoWorkEventArgs(procPars))
+                Assert.Equal(run.Item2, String.Join(" ", Directory.GetFiles(dir).Select(AddressOf Path.GetFileName).OrderBy(Function(f) f)))
+            Next
+        Finally
+            app.Drop("txtPath", "dropPathIn_DragDrop", app.Music)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheDeleteKeySendsTheFileToTheTrash()
         Try
             Dim dir = newFolder("sort-delete", "gone" & Guid.NewGuid.ToString("N"), "zz")
