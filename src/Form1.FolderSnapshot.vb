@@ -116,9 +116,9 @@ Partial Class Form1
                     fileType = browserFilesTypes
             End Select
         End If
-        ' This is a substring search of the lowercased extension in the type list, so list entries
-        ' must be lowercase. For example, "Song.MP3" gives ".mp3", which is found in
-        ' musicFilesTypes.
+        ' The lowercased extension must match a whole "*.ext" entry of the type list, so list
+        ' entries must be lowercase. For example, "Song.MP3" gives ".mp3", which is found in
+        ' musicFilesTypes as "*.mp3;", while ".mp" is not.
         validMedia = (InStr(fileType & ";", "*" & LCase(Path.GetExtension(fileName)) & ";") > 0)
     End Function
 
